@@ -1,0 +1,105 @@
+Option Strict Off
+Option Explicit On
+Imports System.Text.RegularExpressions
+
+
+Public Class Form2
+    Inherits System.Windows.Forms.Form
+    Dim FirstRun As Boolean = False
+    Dim FirstRun1 As Boolean = False
+    Dim GLDrive As String = "C:\"
+    Dim FR As Boolean = False
+    Private Sub GetGlDrive()
+        Dim FN As String = Application.StartupPath
+        If Microsoft.VisualBasic.Right(FN, 1) <> "\" Then FN += "\"
+        FN += "Drive.txt"
+        Dim FIP As New IO.FileInfo(FN)
+        If FIP.Exists = True Then
+            Dim FSZ As New System.IO.FileStream(FN, System.IO.FileMode.Open)
+            Dim SR As New System.IO.StreamReader(FSZ)
+            ' Only the last line of Drive.txt is kept.
+            Do While SR.Peek > -1
+                GLDrive = SR.ReadLine
+            Loop
+            SR.Close()
+        Else
+            GLDrive = "C:\"
+        End If
+        If Microsoft.VisualBasic.Right(GLDrive, 1) <> "\" Then GLDrive += "\"
+    End Sub
+
+    Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FirstRun = True
+
+        Dim objIniFile As New clsIniFile
+        Dim strIniFile As String
+        Dim Pack As String
+        Dim CIN As String
+
+        objIniFile.INIFileName = GLDrive & "itaxsite.ini"
+        Label2.Text = objIniFile.GetValue("CHALLAN", "PAN")
+        Pack = objIniFile.GetValue("CHALLAN", "PACK")
+        CIN = objIniFile.GetValue("CHALLAN", "CIN")
+        objIniFile = Nothing
+
+        strIniFile = Application.StartupPath & "\CheckPan.bat"
+        Dim fi As New IO.FileInfo(strIniFile)
+        ' The batch file must be deleted first because FileMode.CreateNew throws if it exists.
+        If fi.Exists = True Then     ' False means file not found
+            Kill(strIniFile)
+        End If
+10:     Dim fsz As New System.IO.FileStream(strIniFile, System.IO.FileMode.CreateNew)
+        Dim strOPFile As String
+        strOPFile = Application.StartupPath & "\a.txt"
+        Dim fi1 As New IO.FileInfo(strOPFile)
+        ' A leftover a.txt is deleted so a previous result is never shown as this one.
+        If fi1.Exists = True Then Kill(strOPFile)
+
+        Dim s As New IO.StreamWriter(fsz)
+        Dim S1 As String = ""
+
+        S1 = "Java -cp GetPanInfo-Client.jar com.in.service.pan.PanWSClient " & Regex.Replace(Label2.Text, "[^A-Za-z0-9]", "") & " " & Val(Format(Now, "yyyyddHHMM") & "") * 36.799 & ">a.txt"
+        s.WriteLine("@echo off")
+        s.WriteLine(S1)
+        s.Close()
+        fsz.Close()
+        Process.Start(strIniFile)
+        Me.Cursor = Cursors.WaitCursor
+        'get the status from the txt file
+
+        On Error GoTo 30
+20:     If fi1.Exists = True Then
+            ' The result is read from a copy. If a.txt is still held by the Java client, the copy
+            ' or open fails, and On Error jumps to 30 to retry.
+            FileCopy(Application.StartupPath & "\" & "a.txt", Application.StartupPath & "\" & "b.txt")
+            Dim FZ As New System.IO.FileStream(Replace(strOPFile, "a.txt", "b.txt"), IO.FileMode.Open)
+            Dim s2 As New IO.StreamReader(FZ)
+            S1 = s2.ReadToEnd()
+            ' An empty file means the client has not written yet, so b.txt is removed and the
+            ' check repeats.
+            If S1 <> "" Then
+                Kill(strIniFile)
+                MsgBox(Replace(S1, "Error if any:null", ""), MsgBoxStyle.Information, "JALRIVIA PAN Verification")
+                End
+            Else
+                FZ.Close()
+                Kill(Application.StartupPath & "\b.txt")
+                GoTo 30
+            End If
+            Exit Sub
+        End If
+30:     fi1 = Nothing
+        ' A fresh FileInfo is needed because FileInfo caches Exists, so the old instance would
+        ' never see a.txt appear.
+        fi1 = New IO.FileInfo(strOPFile)
+        GoTo 20
+    End Sub
+
+    Private Sub ButEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButEnd.Click
+        End
+    End Sub
+
+    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+
+    End Sub
+End Class

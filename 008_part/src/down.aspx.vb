@@ -1,0 +1,203 @@
+Imports System.IO
+Imports System.Net
+
+Partial Class down
+    Inherits System.Web.UI.Page
+    Private ObjM As New SolviNo.Mastvat1
+    Dim ccCookie As New CookieContainer()
+    Dim sPostString As String = String.Empty
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        If IsPostBack = False Then
+            Dim sUsrid As String = Nothing
+            Dim sPwd As String = Nothing
+            Dim sTan As String = Nothing
+            Dim sreqNo As String = Nothing
+            Dim sreqType As String = Nothing
+            Dim sform16SeqNo As String = Nothing
+
+            If Request.Params("a1") IsNot Nothing AndAlso Request.Params("a1").Trim() <> "" Then
+                sUsrid = Request.Params("a1").Trim().ToUpper()
+            End If
+            If Request.Params("a2") IsNot Nothing AndAlso Request.Params("a2").Trim() <> "" Then
+                sPwd = Request.Params("a2").Trim()
+            End If
+            If Request.Params("a3") IsNot Nothing AndAlso Request.Params("a3").Trim() <> "" Then
+                sTan = Request.Params("a3").Trim().ToUpper()
+            End If
+            If Request.Params("reqNo") IsNot Nothing AndAlso Request.Params("reqNo").Trim() <> "" Then
+                sreqNo = Request.Params("reqNo").Trim()
+            End If
+            If Request.Params("reqType") IsNot Nothing AndAlso Request.Params("reqType").Trim() <> "" Then
+                sreqType = Request.Params("reqType").Trim().ToUpper()
+            End If
+            If Request.Params("form16SeqNo") IsNot Nothing AndAlso Request.Params("form16SeqNo").Trim() <> "" Then
+                sform16SeqNo = Request.Params("form16SeqNo").Trim()
+            End If
+
+            Checklogin(sUsrid, sPwd, sTan, sreqNo, sreqType, sform16SeqNo)
+        End If
+
+    End Sub
+    Private Sub Checklogin(ByVal a1 As String, ByVal a2 As String, ByVal a3 As String, ByVal a4 As String, ByVal a5 As String, ByVal a6 As String)
+        Try
+            Dim objRequest As HttpWebRequest = WebRequest.Create("https://www.tin-nsdl.com")
+            objRequest.Timeout = 30000
+            Dim objResponse As HttpWebResponse = objRequest.GetResponse()
+            objRequest.Abort() 'This releases the connection
+        Catch
+            ShowOutput("<center><b><span class=""clsRed"">You are not Connected to Internet.Please check your Internet Connection to use Online Activities...</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Exit Sub
+        End Try
+        If (Not a1 Is Nothing And Not a2 Is Nothing And Not a3 Is Nothing And Not a4 Is Nothing And Not a5 Is Nothing And Not a6 Is Nothing) Then
+            Download(a1, a2, a3, a4, a5, a6)
+        Else
+            ShowOutput("<center><b><span class=""clsRed"">Invalid Use Of Url.</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+        End If
+    End Sub
+    Private Sub Download(ByVal UsrId As String, ByVal Pwd As String, ByVal Tan As String, ByVal Rno As String, ByVal Rtype As String, ByVal Fno As String)
+        Dim objResp1 As HttpWebResponse = Nothing
+        Dim sHtml As String = Nothing
+        Dim sPostURL As String = Nothing
+        Dim sUrl As String = Nothing
+        Dim Rurl As String = Nothing
+        Dim sRef As String = Nothing
+        Dim sCookie As String = Nothing
+        Dim sCookie1 As String = Nothing
+        Dim sCookie2 As String = Nothing
+        Dim id As String = Nothing
+        Dim sFileName As String = Nothing
+        Dim strDownloadPath As String = Nothing
+        Dim errormsg As String = Nothing
+        Try
+            sHtml = ObjM.GetWebResponseString("https://onlineservices.tin.nsdl.com/TIN/JSP/security/TanLogin.jsp", Nothing, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml, */*", ccCookie, Nothing, Nothing)
+            sPostURL = "https://onlineservices.tin.nsdl.com" & ObjM.getposturl(sHtml).Trim()
+        Catch
+            ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End Try
+
+        sPostString = String.Empty
+        sPostString = sPostString & "tanuser=yes"
+        sPostString = sPostString & "&usecertificate=false"
+        sPostString = sPostString & "&signature="
+        sPostString = sPostString & "&userType=USR2"
+        sPostString = sPostString & "&userid=" & Server.UrlEncode(UsrId.Trim())
+        sPostString = sPostString & "&password=" & Server.UrlEncode(Pwd.Trim())
+        sPostString = sPostString & "&tan=" & Server.UrlEncode(Tan.Trim())
+        sPostString = sPostString & "&submit=" & "Submit"
+        Try
+            sHtml = ObjM.GetWebResponseString(sPostURL, "https://onlineservices.tin.nsdl.com/TIN/JSP/security/TanLogin.jsp", "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+        Catch
+            ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End Try
+        If (sHtml.Contains("Following errors occured while processing") = True) And sHtml.Contains("LOGIN") = True Then
+
+            errormsg = ObjM.getUL(sHtml, "logonForm")
+            ShowOutput("<center><b><span class=""clsRed"">Following errors occured while processing:<br/>" & errormsg & "</span></b><br /><br /><center><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End If
+        Dim cc As CookieCollection = ccCookie.GetCookies(New Uri(sPostURL))
+        sCookie = ((cc(0)).ToString())
+        sCookie1 = ((cc(1)).ToString())
+        sCookie2 = ((cc(2)).ToString())
+        sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
+        id = ObjM.getcode(sHtml)
+        Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
+        Try
+            objResp1 = ObjM.GetWebResponse1(Rurl, sPostURL, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sRef, Nothing, Nothing)
+            sCookie = (objResp1.Headers(8)).ToString()
+            sHtml = New StreamReader(objResp1.GetResponseStream()).ReadToEnd()
+            sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
+            id = ObjM.getcode(sHtml)
+        Catch
+            sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
+            Rurl = sPostURL
+            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+            ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End Try
+        sUrl = "https://onlineservices.tin.nsdl.com/TIN/reqDownloadFile.do?ID=" & id & "&reqNo=" & Rno.Trim() & "&reqType=" & Rtype.Trim() & "&form16SeqNo=" & Fno.Trim()
+        Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
+        Try
+            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sRef, Nothing, Nothing)
+            sFileName = getFileName(objResp1.Headers.ToString())
+
+            strDownloadPath = Server.MapPath("~/TDS-Downloads/")
+
+            If Not (System.IO.Directory.Exists(strDownloadPath)) Then
+                System.IO.Directory.CreateDirectory(strDownloadPath)
+            End If
+
+            strDownloadPath = strDownloadPath & Path.GetFileName(sFileName.Trim())
+
+            Dim stream As System.IO.Stream = objResp1.GetResponseStream()
+            Dim bytes As Byte() = New Byte(99999) {}
+            Dim toRead As Integer = bytes.Length
+            Dim length As Integer = 0
+            Dim read As Integer
+            Do While toRead > 0
+                read = stream.Read(bytes, length, toRead)
+                If read = 0 Then
+                    Exit Do
+                End If
+                length += read
+                toRead -= read
+            Loop
+            Dim writeStream As New System.IO.FileStream(strDownloadPath, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+            writeStream.Write(bytes, 0, length)
+            stream.Close()
+            writeStream.Close()
+        Catch
+            sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
+            Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
+            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+            ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End Try
+
+
+        sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
+        Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
+        objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+        ShowOutput("<center><span class=""clsRed"">Download Complete..<br /><br />Your Downloaded File Path -->>  <b>" & strDownloadPath & "</b></span><br /><br /><center><input type=""button"" value=""Go Back"" onClick=""history.back();"" /></center>")
+
+
+    End Sub
+    Public Function getFileName(ByVal sPageHtml As String) As String
+        Dim fName As String = String.Empty
+        Dim sStartString As String = String.Empty
+        Dim iStartindex As Integer = 0
+        Dim iEndindex As Integer = 0
+
+        Dim sFname As String = Nothing
+        Dim str As String = "Vary"
+        If sPageHtml.Contains(str) Then
+            iStartindex = sPageHtml.IndexOf(str)
+            If iStartindex >= 0 Then
+                sStartString = str
+                Do
+                    Try
+                        sStartString = sPageHtml.Substring(iStartindex - 1, 9)
+                        iStartindex -= 1
+                    Catch
+                        iStartindex = -1
+                        Exit Do
+                    End Try
+                Loop While (sStartString <> "filename=")
+                If iStartindex >= 0 Then
+                    iEndindex = sPageHtml.IndexOf("Vary", iStartindex)
+                End If
+            End If
+            If iStartindex >= 0 AndAlso iEndindex >= 0 Then
+                sFname = sPageHtml.Substring(iStartindex, (iEndindex - iStartindex))
+                sFname = sFname.Replace("filename=", "")
+            End If
+        End If
+        Return sFname
+    End Function
+    Private Sub ShowOutput(ByVal sOutput As String)
+        dvResult.InnerHtml = sOutput
+    End Sub
+End Class

@@ -1,0 +1,32 @@
+Imports System.Web
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports System.Web.HttpContext
+
+Partial Class _Default
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    End Sub
+    Protected Sub btnlogin_Click(sender As Object, e As EventArgs)
+        Response.Redirect("ProUpdate.aspx?U=USER0001&P=PASSWORD&PAN=ABCDE1234F&DOB=01-Jan-1970&DESIG=Director&NPwd=PASSWORD&Mob=9000000000&Email=user@mail.example")
+    End Sub
+    Protected Sub btnConso_Click(sender As Object, e As EventArgs)
+
+       Response.Redirect("ConsoReq.aspx?U=USER0001&P=PASSWORD&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+
+    End Sub
+    Protected Sub btnJustReq_Click(sender As Object, e As EventArgs)
+        Response.Redirect("JustiReq.aspx?U=USER0001&P=PASSWORD&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+    End Sub
+    Protected Sub btnDeductorReg_Click(sender As Object, e As EventArgs)
+        Response.Redirect("DeductorReg.aspx")
+    End Sub
+    Protected Sub btnDownloads_Click(sender As Object, e As EventArgs)
+        Response.Redirect("DownAll.aspx?U=USER0001&P=PASSWORD")
+    End Sub
+    Protected Sub btnReq16A_Click(sender As Object, e As EventArgs)
+        Response.Redirect("Req16A.aspx?U=USER0001&P=PASSWORD&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+    End Sub
+End Class

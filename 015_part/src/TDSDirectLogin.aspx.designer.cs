@@ -1,0 +1,8 @@
+public partial class TDSDirectLogin
+{
+    protected System.Web.UI.HtmlControls.HtmlHead Head1;
+    protected System.Web.UI.WebControls.Button btnLoad;
+    protected System.Web.UI.HtmlControls.HtmlGenericControl spnInfo;
+    protected System.Web.UI.HtmlControls.HtmlGenericControl dvResult;
+    protected System.Web.UI.HtmlControls.HtmlForm form1;
+}
