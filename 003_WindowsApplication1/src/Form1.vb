@@ -44,6 +44,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Rect As System.Drawing.Rectangle = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea
         Me.Left = 0
+        GetGlDrive()
 
         ' Must be set before Navigate so the first completed document takes the click branch.
         FirstRun = True
@@ -55,7 +56,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub WB1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Private Sub WB1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WB1.DocumentCompleted
         If FirstRun Then
             ' Flags are switched before acting so the page loaded by the click is handled by the
             ' fill branch, and every page after by the summary branch.

@@ -30,6 +30,7 @@ Public Class Form2
 
     Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FirstRun = True
+        GetGlDrive()
 
         Dim objIniFile As New clsIniFile
         Dim strIniFile As String

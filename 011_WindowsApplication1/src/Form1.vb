@@ -32,6 +32,7 @@ Public Class Form1
         Me.Height = MyWorkArea.Height - 75
         Me.Width = MyWorkArea.Width - 350
         Me.Left = 0
+        GetGlDrive()
         Me.Top = MyWorkArea.Top + 50
         WB1.Height = Me.Height - 50
         WB1.Width = Me.Width - 50

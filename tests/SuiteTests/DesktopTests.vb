@@ -1,0 +1,56 @@
+Imports System.IO
+Imports NUnit.Framework
+
+''' <summary>The desktop tools 003, 010 and 011, each given Drive.txt naming a folder with its ini file.</summary>
+<TestFixture>
+Public Class DesktopTests
+    Private Function Prepare(ByVal part As String, ByVal iniName As String, ByVal ini As String) As String
+        Dim data As String = Path.Combine(Path.GetTempPath(), part & "-data")
+        Directory.CreateDirectory(data)
+        File.WriteAllText(Path.Combine(data, iniName), ini)
+        File.WriteAllText(Path.Combine(PartOutput(part), "Drive.txt"), data)
+        Return Path.Combine(PartOutput(part), "WindowsApplication1.exe")
+    End Function
+
+    <Test>
+    Public Sub PanCheckShowsTheServiceAnswerForTheIniPan()
+        Dim exe As String = Prepare("003_WindowsApplication1", "itaxsite.ini", "[CHALLAN]" & vbLf & "PAN=AAAPA-1234A" & vbLf)
+        Using p As Process = StartProgram(exe, "")
+            Try
+                Assert.IsTrue(WaitForWindow("JALRIVIA PAN Verification", 30000))
+                Dim answer As String = File.ReadAllText(Path.Combine(PartOutput("003_WindowsApplication1"), "a.txt"))
+                StringAssert.Contains("Name : ASHOK KUMAR AGARWAL", answer)
+                Assert.IsFalse(File.Exists(Path.Combine(PartOutput("003_WindowsApplication1"), "CheckPan.bat")))
+            Finally
+                p.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <TestCase("003_WindowsApplication1", "itaxsite.ini", "280")>
+    <TestCase("011_WindowsApplication1", "TDSsite.ini", "")>
+    Public Sub ChallanFormOpens(ByVal part As String, ByVal iniName As String, ByVal arguments As String)
+        Dim exe As String = Prepare(part, iniName, "[CHALLAN]" & vbLf & "PAN=AAAPA1234A" & vbLf)
+        Using p As Process = StartProgram(exe, arguments)
+            Try
+                Assert.IsTrue(WaitForWindow("JALRIVIA Challan Depositing", 30000))
+            Finally
+                p.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub TracesLoginTitleFollowsTheIniWorkAndEmptyWorkEnds()
+        Dim exe As String = Prepare("010_WindowsApplication1", "TDSSite.ini", "[JALRIVIA]" & vbLf & "TAN=DELA12345B" & vbLf & "Work=Profile Update" & vbLf)
+        Using p As Process = StartProgram(exe, "")
+            Try
+                Assert.IsTrue(WaitForWindow("JALRIVIA TDS Profile Update", 30000))
+            Finally
+                p.Kill()
+            End Try
+        End Using
+        Prepare("010_WindowsApplication1", "TDSSite.ini", "[JALRIVIA]" & vbLf & "TAN=DELA12345B" & vbLf)
+        RunProgram(exe, "", "", 30000)
+    End Sub
+End Class
