@@ -7,14 +7,14 @@ Public Class Form1
         Me.Cursor = Cursors.WaitCursor
 
 
-        Dim V1 As New TDSCSI.MDAService
+        Dim V1 As New TDSCSI.JALRIVIAService
         Dim B() As Byte
         Dim Cl As ItaxLib.ItaxLib
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
 
         ' Any "&" in the password is sent as "%26"; no other character is changed.
-        B = V1.MDAGetITRV_New(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  GetITRVRcpt")
+        B = V1.JALRIVIAGetITRV_New(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  GetITRVRcpt")
 
         ' Replies under 500 bytes are taken as a text message and shown at the end. Only longer
         ' replies are saved and decrypted.
@@ -61,7 +61,7 @@ Public Class Form1
     Public Sub TAPAS_26ASP(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal AssYear As String, ByVal TempFile As String)
         Me.Cursor = Cursors.WaitCursor
 
-        Dim V1 As New TDSCSI.MDAService
+        Dim V1 As New TDSCSI.JALRIVIAService
         Dim B() As Byte
         Dim Cl As ItaxLib.ItaxLib
         Dim FileInf As System.IO.FileInfo
@@ -69,7 +69,7 @@ Public Class Form1
 
         ' The service gets only the first four characters of AssYear, while the parser supplied
         ' seven.
-        B = V1.MDAGet26ASView(UserID, Replace(PWD, "&", "%26"), DOB, Mid(AssYear, 1, 4), "MDA  Get26ASVW")
+        B = V1.JALRIVIAGet26ASView(UserID, Replace(PWD, "&", "%26"), DOB, Mid(AssYear, 1, 4), "MDA  Get26ASVW")
 
         If B.Length < 500 Then
         Else
@@ -109,7 +109,7 @@ Public Class Form1
     End Sub
     Public Sub TAPAS_26AS(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal AssYear As String, ByVal TempFile As String)
         On Error GoTo L1
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B() As Byte
 
         Dim A As ItaxLib.ItaxLib
@@ -119,9 +119,9 @@ Public Class Form1
         MsgBox("Press OK to began Downloading File...")
         Dim TriedAgain As Integer
         TriedAgain = 1
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 5:
-        B = V1.MDAGet26AS(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  Get26AS")
+        B = V1.JALRIVIAGet26AS(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  Get26AS")
 
         If B.Length >= 500 Then GoTo LLL
 10:
@@ -199,7 +199,7 @@ LLL:
     End Sub
     Public Sub TAPAS_WebsErvice(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal AssYear As String, ByVal TempFile As String)
         On Error GoTo L0
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
@@ -207,11 +207,11 @@ LLL:
         Dim TriedAgain As Integer
         TriedAgain = 1
         MsgBox("Press OK to began Downloading File...")
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 
         ' This reply is a string and is written as text, unlike the byte replies that get
         ' decrypted.
-        B = V1.MDAGetACK_New(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  GetAck")
+        B = V1.JALRIVIAGetACK_New(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  GetAck")
 
         FileInf = New IO.FileInfo(TempFile)
         If FileInf.Exists = True Then FileInf.Delete()
@@ -228,16 +228,16 @@ L0:
 
     End Sub
     Public Sub TAPAS_WebsErvice1(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal AssYear As String, ByVal TempFile As String)
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
         Dim W1 As IO.StreamWriter
 
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 
         ' The refund-status call takes no assessment year.
-        B = V1.MDAGetRefundStatus(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetRfdStats")
+        B = V1.JALRIVIAGetRefundStatus(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetRfdStats")
 
         FileInf = New IO.FileInfo(TempFile)
         If FileInf.Exists = True Then FileInf.Delete()
@@ -250,15 +250,15 @@ L0:
 
     End Sub
     Public Sub TAPAS_CAList(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal TempFile As String)
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
         Dim W1 As IO.StreamWriter
 
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 
-        B = V1.MDAGetCAList(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetCALIST")
+        B = V1.JALRIVIAGetCAList(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetCALIST")
 
         FileInf = New IO.FileInfo(TempFile)
         If FileInf.Exists = True Then FileInf.Delete()
@@ -271,15 +271,15 @@ L0:
 
     End Sub
     Public Sub TAPAS_ClientList(ByVal UserID As String, ByVal PWD As String, ByVal DOB As String, ByVal TempFile As String)
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
         Dim W1 As IO.StreamWriter
 
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 
-        B = V1.MDAGetCAClientList(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetCAClientLIST")
+        B = V1.JALRIVIAGetCAClientList(UserID, Replace(PWD, "&", "%26"), DOB, "MDA  GetCAClientLIST")
 
         FileInf = New IO.FileInfo(TempFile)
         If FileInf.Exists = True Then FileInf.Delete()
@@ -402,14 +402,14 @@ L0:
 
     Public Sub TAPAS_FT_CHV(ByVal TempTAN As String, ByVal TempFrom As String, ByVal TempTo As String, ByVal TempFile As String)
         On Error GoTo L0
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
         Dim W1 As IO.StreamWriter
         Dim TriedAgain As Integer
         TriedAgain = 1
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
         Dim TDC As String
 
         Dim HND2 As IO.FileStream
@@ -452,17 +452,17 @@ L0:
     End Sub
     Public Sub TAPAS_FT_RECT(ByVal TempTAN As String, ByVal TempACK As String, ByVal TempFile As String)
         On Error GoTo L0
-        Dim V1 As TDSCSI.MDAService
+        Dim V1 As TDSCSI.JALRIVIAService
         Dim B As String
         Dim FileInf As System.IO.FileInfo
         Dim F1 As IO.FileStream
         Dim W1 As IO.StreamWriter
         Dim TriedAgain As Integer
         TriedAgain = 1
-        V1 = New TDSCSI.MDAService
+        V1 = New TDSCSI.JALRIVIAService
 
 5:
-        B = V1.MDAGetRRNReceipt(TempTAN, TempACK, "MDA  GetRRNRcptNo")
+        B = V1.JALRIVIAGetRRNReceipt(TempTAN, TempACK, "MDA  GetRRNRcptNo")
 
         FileInf = New IO.FileInfo(TempFile)
         If FileInf.Exists = True Then FileInf.Delete()
