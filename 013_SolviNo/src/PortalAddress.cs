@@ -1,0 +1,55 @@
+using System;
+using System.Configuration;
+using System.Net;
+
+namespace SolviNo
+{
+    /// <summary>
+    /// Sends the requests the pages make to the portals they name to the host set by the site's
+    /// appSetting "PortalBase" (the portal stand-ins on this machine), e.g.
+    /// https://www.tdscpc.gov.in/app/login.xhtml is asked of PortalBase + "www.tdscpc.gov.in/app/login.xhtml".
+    /// Without the setting the portals are asked directly.
+    /// </summary>
+    internal class PortalAddress : IWebRequestCreate
+    {
+        private static readonly string[] Hosts = { "www.tdscpc.gov.in", "www.google.com", "incometaxindiaefiling.gov.in",
+            "onlineservices.tin.nsdl.com", "tin.tin.nsdl.com", "www.tin-nsdl.com" };
+        private static bool registered;
+        private readonly string portalBase;
+
+        private PortalAddress(string portalBase)
+        {
+            this.portalBase = portalBase.TrimEnd('/') + "/";
+        }
+
+        internal static void Register()
+        {
+            lock (Hosts)
+            {
+                if (registered) return;
+                registered = true;
+                string portalBase = ConfigurationManager.AppSettings["PortalBase"];
+                if (string.IsNullOrEmpty(portalBase)) return;
+                PortalAddress creator = new PortalAddress(portalBase);
+                foreach (string host in Hosts)
+                {
+                    WebRequest.RegisterPrefix("https://" + host + "/", creator);
+                    WebRequest.RegisterPrefix("http://" + host + "/", creator);
+                }
+            }
+        }
+
+        public WebRequest Create(Uri uri)
+        {
+            return WebRequest.CreateDefault(new Uri(portalBase + uri.Host + uri.PathAndQuery));
+        }
+
+        /// <summary>The address a portal page is asked of, for a browser that is sent to it.</summary>
+        internal static string Resolve(string url)
+        {
+            string portalBase = ConfigurationManager.AppSettings["PortalBase"];
+            Uri uri = new Uri(url);
+            return string.IsNullOrEmpty(portalBase) ? url : new PortalAddress(portalBase).portalBase + uri.Host + uri.PathAndQuery;
+        }
+    }
+}
