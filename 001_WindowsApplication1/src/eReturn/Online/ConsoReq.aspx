@@ -7,6 +7,7 @@
 <form id="form1" runat="server">
 <span id="spnInfo" runat="server"></span>
 <div id="dvResult" runat="server"></div>
+<asp:Button ID="btnLoad" runat="server" Text="Load" OnClick="btnLoad_Click" /><br />
 </form>
 </body>
 </html>

@@ -1,0 +1,247 @@
+' Stand-in for the tax portals the web site's pages call (TRACES at www.tdscpc.gov.in, and the
+' www.google.com reachability check): one HTTP server on this machine. The site's appSetting
+' PortalBase sends https://host/path to http://localhost:8091/host/path. Pages are plain forms
+' holding the fields the pages read; replies are computed from what is posted, against
+' accounts.csv (user, password, TAN, name, category, PAN of the organisation), statements.csv
+' (TAN, FY, quarter, form, token, BSR, date, challan serial, amount, then up to three deductee
+' PAN/amount pairs) and pans.csv (PAN, name). Each captcha's code is printed on stdout.
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.IO
+Imports System.Net
+Imports System.Text
+Imports System.Web
+
+Module Program
+    Private ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly Sessions As New Dictionary(Of String, PortalSession)
+    Private ReadOnly Random As New Random()
+    Private Accounts As List(Of String())
+    Private RequestNumber As Integer = 5210000
+
+    Private Class PortalSession
+        Public Captcha As String
+        Public Account As String()
+        Public Statement As String()
+        Public AuthCode As String
+        Public ViewState As String
+        Public NewPassword As String
+    End Class
+
+    Sub Main(ByVal args() As String)
+        Accounts = Rows("accounts.csv")
+        Dim listener As New HttpListener()
+        listener.Prefixes.Add("http://localhost:" & If(args.Length > 0, args(0), "8091") & "/")
+        listener.Start()
+        Console.WriteLine("Portals stand-in listening")
+        Do
+            Dim context As HttpListenerContext = listener.GetContext()
+            Try
+                Handle(context)
+            Catch ex As Exception
+                Send(context, 500, "text/plain", Encoding.UTF8.GetBytes(ex.ToString()))
+            End Try
+        Loop
+    End Sub
+
+    Private Function Rows(ByVal name As String) As List(Of String())
+        Return File.ReadAllLines(Path.Combine(Folder, name)).Where(Function(l) l <> "").Select(Function(l) l.Split(","c)).ToList()
+    End Function
+
+    Private Sub Send(ByVal context As HttpListenerContext, ByVal status As Integer, ByVal type As String, ByVal data As Byte())
+        context.Response.StatusCode = status
+        context.Response.ContentType = type
+        context.Response.ContentLength64 = data.Length
+        context.Response.OutputStream.Write(data, 0, data.Length)
+        context.Response.Close()
+    End Sub
+
+    Private Function Token(ByVal length As Integer, Optional ByVal chars As String = "ABCDEFGHJKLMNPQRSTUVWXYZ23456789") As String
+        Dim sb As New StringBuilder()
+        For i As Integer = 1 To length
+            sb.Append(chars(Random.Next(chars.Length)))
+        Next
+        Return sb.ToString()
+    End Function
+
+    Private Sub Handle(ByVal context As HttpListenerContext)
+        Dim parts As String() = context.Request.Url.AbsolutePath.TrimStart("/"c).Split(New Char() {"/"c}, 2)
+        Dim host As String = parts(0), page As String = If(parts.Length > 1, parts(1), "")
+        Dim form As Specialized.NameValueCollection
+        Using reader As New StreamReader(context.Request.InputStream)
+            form = HttpUtility.ParseQueryString(reader.ReadToEnd())
+        End Using
+        Dim cookie As Cookie = context.Request.Cookies("JSESSIONID")
+        Dim id As String = If(cookie Is Nothing OrElse Not Sessions.ContainsKey(cookie.Value), Nothing, cookie.Value)
+        If id Is Nothing Then
+            id = Token(24)
+            Sessions(id) = New PortalSession()
+            context.Response.AppendHeader("Set-Cookie", "JSESSIONID=" & id & "; Path=/")
+        End If
+        Dim s As PortalSession = Sessions(id)
+        If host = "www.google.com" Then
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("Search", "")))
+        ElseIf host = "www.tdscpc.gov.in" AndAlso page = "app/srv/GetCaptchaImg" Then
+            s.Captcha = Token(6)
+            Console.WriteLine("captcha " & s.Captcha)
+            Send(context, 200, "image/png", CaptchaImage(s.Captcha))
+        ElseIf host = "www.tdscpc.gov.in" Then
+            Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Traces(page, context.Request.HttpMethod = "POST", context.Request.QueryString, form, s)))
+        Else
+            Send(context, 404, "text/plain", Encoding.UTF8.GetBytes("Not Found"))
+        End If
+    End Sub
+
+    Private Function CaptchaImage(ByVal code As String) As Byte()
+        Using image As New Bitmap(130, 40), g As Graphics = Graphics.FromImage(image), font As New Font(FontFamily.GenericSansSerif, 18), stream As New MemoryStream()
+            g.Clear(Color.White)
+            For i As Integer = 1 To 8
+                g.DrawLine(Pens.Gray, Random.Next(130), Random.Next(40), Random.Next(130), Random.Next(40))
+            Next
+            g.DrawString(code, font, Brushes.Black, 8, 6)
+            image.Save(stream, ImageFormat.Png)
+            Return stream.ToArray()
+        End Using
+    End Function
+
+    Private Function Html(ByVal title As String, ByVal body As String) As String
+        Return "<html><head><title>" & title & "</title></head><body>" & body & "</body></html>"
+    End Function
+
+    Private Function Hidden(ByVal id As String, ByVal value As String) As String
+        Return "<input type=""hidden"" name=""" & id & """ id=""" & id & """ value=""" & HttpUtility.HtmlAttributeEncode(value) & """ />"
+    End Function
+
+    ''' <summary>A JSF form: its fields and a new view state, which the next post must send back.</summary>
+    Private Function JsfForm(ByVal s As PortalSession, ByVal formId As String, ByVal fields As String) As String
+        s.ViewState = Random.Next(1000, 9999) & ":" & Random.Next(1000, 9999)
+        Return "<form id=""" & formId & """ name=""" & formId & """ method=""post"">" & fields & Hidden(formId & "_SUBMIT", "1") & Hidden("javax.faces.ViewState", s.ViewState) & "</form>"
+    End Function
+
+    Private Function ErrorDiv(ByVal message As String) As String
+        Return If(message = "", "", "<div id=""err_Summary"" class=""error"">" & message & "</div>")
+    End Function
+
+    Private Function LoginPage(ByVal s As PortalSession, ByVal message As String, ByVal query As Specialized.NameValueCollection) As String
+        Dim spans As String = If(message = "", "", "<span class=""err_Summary"">" & message & "</span><span class=""right mandatory"">" & message & "</span>")
+        Return Html("TRACES Login", spans & "<form id=""loginForm"" name=""loginForm"" method=""post"" action=""j_security_check"">" &
+                    "<input type=""text"" name=""username"" value=""" & HttpUtility.HtmlAttributeEncode(query("username")) & """ />" &
+                    "<input type=""text"" name=""j_tanPan"" value=""" & HttpUtility.HtmlAttributeEncode(query("tan")) & """ />" &
+                    "<input type=""password"" name=""j_password"" /><img src=""srv/GetCaptchaImg"" /><input type=""text"" name=""j_captcha"" />" &
+                    "<input type=""submit"" name=""clickLogin"" value=""Go"" /></form>")
+    End Function
+
+    Private Function Amount(ByVal value As String) As Decimal
+        Dim d As Decimal
+        Return If(Decimal.TryParse(value, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, d), d, -1D)
+    End Function
+
+    Private Function FindStatement(ByVal s As PortalSession, ByVal fy As String, ByVal qr As String, ByVal ft As String) As String()
+        Return Rows("statements.csv").FirstOrDefault(Function(r) r(0) = s.Account(2) AndAlso r(1) = fy AndAlso r(2) = qr AndAlso r(3) = ft)
+    End Function
+
+    ''' <summary>The statement verification (KYC) form for the statement chosen in this session.</summary>
+    Private Function KycForm(ByVal s As PortalSession, ByVal message As String) As String
+        If s.Statement Is Nothing Then Return Html("Statement Verification", ErrorDiv("No statement is chosen for verification"))
+        Dim count As Integer = Enumerable.Range(0, 3).Count(Function(i) s.Statement(9 + 2 * i) <> "")
+        Return Html("Statement Verification", ErrorDiv(message) & JsfForm(s, "dedkyc",
+            Hidden("stmtSpecKyc", "1") & Hidden("tan", s.Account(2)) & Hidden("dedCount", count.ToString()) &
+            "<input type=""text"" name=""token"" /><input type=""text"" name=""bsr"" /><input type=""submit"" name=""clickKYC"" value=""Proceed"" />"))
+    End Function
+
+    ''' <summary>Whether the posted challan and deductee details are those of the chosen statement.</summary>
+    Private Function KycMatches(ByVal s As PortalSession, ByVal form As Specialized.NameValueCollection) As Boolean
+        Dim r As String() = s.Statement
+        If r Is Nothing OrElse form("tan") <> s.Account(2) OrElse form("token") <> r(4) OrElse form("bsr") <> r(5) OrElse
+           form("dtoftaxdep") <> r(6) OrElse form("csn") <> r(7) OrElse Amount(form("chlnamt")) <> Amount(r(8)) Then Return False
+        For i As Integer = 1 To 3
+            Dim pan As String = If(form("pan" & i), "").Trim(), amt As String = If(form("amt" & i), "").Trim()
+            If pan <> r(7 + 2 * i) OrElse (pan <> "" AndAlso Amount(amt) <> Amount(r(8 + 2 * i))) Then Return False
+        Next
+        Return True
+    End Function
+
+    Private Function ProfileForm(ByVal s As PortalSession, ByVal message As String) As String
+        Dim options As String = String.Join("", {"Company", "Firm", "Individual/HUF", "Government"}.Select(
+            Function(c) "<option value=""" & c & """" & If(c = s.Account(4), " selected=""selected""", "") & ">" & c & "</option>"))
+        Return Html("Profile", ErrorDiv(message) & JsfForm(s, "deamProfileForm",
+            "<select name=""categoryOfOrg"" id=""categoryOfOrg"">" & options & "</select>" & Hidden("PANOfOrg", s.Account(5)) &
+            "<input type=""text"" name=""PAN"" /><input type=""submit"" name=""proceed"" value=""Proceed"" />"))
+    End Function
+
+    Private Function Traces(ByVal page As String, ByVal post As Boolean, ByVal query As Specialized.NameValueCollection,
+                            ByVal form As Specialized.NameValueCollection, ByVal s As PortalSession) As String
+        page = page.Replace("app/srv/", "app/")
+        If page = "app/login.xhtml" Then Return LoginPage(s, "", query)
+        If page = "app/j_security_check" Then
+            Dim user As String() = If(form("j_username"), "").Split("^"c)
+            Dim account As String() = Accounts.FirstOrDefault(Function(r) r(0) = user(0).ToUpper() AndAlso r(1) = form("j_password") AndAlso (user.Length = 1 OrElse r(2) = user(1).ToUpper()))
+            Dim captcha As String = s.Captcha
+            s.Captcha = Nothing
+            If captcha IsNot Nothing AndAlso Not String.Equals(form("j_captcha"), captcha, StringComparison.OrdinalIgnoreCase) Then Return LoginPage(s, "Invalid Captcha", query)
+            If account Is Nothing Then Return LoginPage(s, "Invalid User ID/Password", query)
+            s.Account = account
+            Return Html("TRACES", "<div id=""welcome"">Welcome " & account(3) & " (" & account(2) & ")</div>")
+        End If
+        If s.Account Is Nothing Then Return LoginPage(s, "Session expired, please login again", query)
+        If post AndAlso form("javax.faces.ViewState") <> s.ViewState Then Return Html("View Expired", ErrorDiv("View expired, please try again"))
+        Select Case page
+            Case "app/ded/justrepdwnld.xhtml", "app/ded/nsdlconsofile.xhtml", "app/ded/panverify.xhtml", "app/ded/download27d.xhtml", "app/deam/deamprofile.xhtml"
+                If Not post Then
+                    If page.EndsWith("deamprofile.xhtml") Then Return ProfileForm(s, "")
+                    Return Html("TRACES", JsfForm(s, "search", Hidden("renderPage1", "true") & "<input type=""text"" name=""finYr"" /><input type=""submit"" value=""Go"" />"))
+                End If
+        End Select
+        Select Case page
+            Case "app/ded/downloadreqspec.xhtml"
+                s.Statement = FindStatement(s, query("fy"), query("qr"), query("ft"))
+                If s.Statement Is Nothing Then Return Html("Download Request", ErrorDiv("No statement found for FY " & query("fy") & " Q" & query("qr") & " Form " & query("ft")))
+                Return KycForm(s, "")
+            Case "app/ded/kyc3form.xhtml"
+                If Not KycMatches(s, form) Then Return KycForm(s, "Invalid details: the challan or deductee details do not match the statement")
+                s.AuthCode = Token(10)
+                Return Html("Statement Verification", "<p>Details verified. Proceed with Transaction</p>" & JsfForm(s, "dedkyc", Hidden("authcode", s.AuthCode)))
+            Case "app/CreateDwnldReqServlet", "app/ded/kyc3confirm.xhtml"
+                If s.AuthCode Is Nothing OrElse form("authcode") <> s.AuthCode Then Return Html("Download Request", ErrorDiv("Invalid authentication code"))
+                s.AuthCode = Nothing
+                RequestNumber += 1
+                Console.WriteLine("request " & RequestNumber)
+                Return Html("Download Request Confirmation", "<h2>Download Request Confirmation</h2><div id=""myProfile""><div>Request Number: " & RequestNumber &
+                            "</div><div>TAN " & s.Account(2) & ", FY " & s.Statement(1) & ", Q" & s.Statement(2) & ", Form " & s.Statement(3) & "</div></div>")
+            Case "app/ded/download27d.xhtml"
+                s.Statement = FindStatement(s, form("bulkfinYr"), form("bulkquarter"), form("bulkformType"))
+                If s.Statement Is Nothing Then Return Html("Form 27D", ErrorDiv("No statement found for FY " & form("bulkfinYr") & " Q" & form("bulkquarter") & " Form " & form("bulkformType")))
+                Dim names As String() = s.Account(3).Split(" "c)
+                Return Html("Form 27D", JsfForm(s, "deducteeDetails", Hidden("hiddenName", s.Account(3)) & Hidden("hiddenFName", names(0)) &
+                            Hidden("hiddenMName", If(names.Length > 2, names(1), "")) & Hidden("hiddenLName", names(names.Length - 1)) &
+                            Hidden("hiddenDesig", "Director") & Hidden("hiddenPlace", "Delhi") & Hidden("hiddenFather", "") & Hidden("displayForm", "true")))
+            Case "app/ded/form27ddetls.xhtml"
+                Return Html("Form 27D", JsfForm(s, "kycformdsc", Hidden("signedData", "") & Hidden("kycentryfrm", "true") & Hidden("isstmtvalid", "true")))
+            Case "app/ded/kyc3formdsc.xhtml"
+                Return KycForm(s, "")
+            Case "app/ded/panverify.xhtml"
+                Dim pan As String = If(form("pannumber"), "").Trim().ToUpper()
+                Dim found As String() = Rows("pans.csv").FirstOrDefault(Function(r) r(0) = pan)
+                Dim search As String = JsfForm(s, "pandetailsForm1", "<input type=""text"" name=""pannumber"" />")
+                If found Is Nothing Then Return Html("PAN Verification", ErrorDiv("No record found for PAN " & pan) & search)
+                Return Html("PAN Verification", "<h3>PAN Details</h3><table class=""userList w990 marginTop10""><tr><th class=""w195 whiteFont leftAlign"">Status</th>" &
+                            "<td class=""even width150"" id=""status"">Active</td><th class=""w195 whiteFont leftAlign"">Name</th><td class=""even"" id=""name"">" & found(1) & "</td></tr></table>" & search)
+            Case "app/deam/deamprofile.xhtml"
+                Dim problem As String = Nothing
+                If form("PANOfOrg") <> s.Account(5) Then problem = "PAN of the organisation does not match"
+                If Not System.Text.RegularExpressions.Regex.IsMatch(If(form("PAN"), ""), "^[A-Z]{5}[0-9]{4}[A-Z]$") Then problem = "Invalid PAN of the authorised person"
+                If If(form("new_password"), "") = "" OrElse form("new_password") <> form("confirm_password") Then problem = "Passwords do not match"
+                If Not System.Text.RegularExpressions.Regex.IsMatch(If(form("mobNo"), ""), "^[0-9]{10}$") Then problem = "Invalid mobile number"
+                If Not If(form("emailId"), "").Contains("@") Then problem = "Invalid email address"
+                If problem IsNot Nothing Then Return ProfileForm(s, problem)
+                s.NewPassword = form("new_password")
+                Return Html("Confirm", "<p>Please confirm the details</p>" & JsfForm(s, "deamConfirmForm", "<input type=""submit"" name=""submit"" value=""Submit"" />"))
+            Case "app/deam/deamconfirm.xhtml"
+                If s.NewPassword Is Nothing Then Return Html("Confirm", ErrorDiv("Nothing to confirm"))
+                s.Account(1) = s.NewPassword
+                s.NewPassword = Nothing
+                Return Html("Registration", "<p>Registration Successful!</p>")
+        End Select
+        Return Html("Not Found", ErrorDiv("Page not found"))
+    End Function
+End Module
