@@ -79,14 +79,20 @@ Module Program
             context.Response.AppendHeader("Set-Cookie", "JSESSIONID=" & id & "; Path=/")
         End If
         Dim s As PortalSession = Sessions(id)
-        If host = "www.google.com" Then
-            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("Search", "")))
-        ElseIf host = "www.tdscpc.gov.in" AndAlso page = "app/srv/GetCaptchaImg" Then
+        If host = "www.google.com" OrElse host = "www.tin-nsdl.com" Then
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("Home", "")))
+        ElseIf (host = "www.tdscpc.gov.in" AndAlso page = "app/srv/GetCaptchaImg") OrElse (host = "incometaxindiaefiling.gov.in" AndAlso page = "e-Filing/CreateCaptcha.do") Then
             s.Captcha = Token(6)
             Console.WriteLine("captcha " & s.Captcha)
             Send(context, 200, "image/png", CaptchaImage(s.Captcha))
         ElseIf host = "www.tdscpc.gov.in" Then
             Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Traces(page, context.Request.HttpMethod = "POST", context.Request.QueryString, form, s)))
+        ElseIf host = "incometaxindiaefiling.gov.in" Then
+            Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Efiling(page, context.Request.HttpMethod = "POST", form, s)))
+        ElseIf host = "tin.tin.nsdl.com" AndAlso page = "oltas/servlet/TanSearch" AndAlso form("submit") = "Download Challan file" Then
+            ChallanFile(context, form)
+        ElseIf host = "tin.tin.nsdl.com" Then
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("OLTAS", "<form method=""post"" action=""/oltas/servlet/TanSearch""><input type=""text"" name=""TAN_NO"" /></form>")))
         Else
             Send(context, 404, "text/plain", Encoding.UTF8.GetBytes("Not Found"))
         End If
@@ -243,5 +249,61 @@ Module Program
                 Return Html("Registration", "<p>Registration Successful!</p>")
         End Select
         Return Html("Not Found", ErrorDiv("Page not found"))
+    End Function
+
+    ''' <summary>
+    ''' OLTAS challan file for a TAN and a period (ddMMyyyy dates posted as day, month, year), from
+    ''' challans.csv (TAN, date ddMMyyyy, BSR, serial, amount): one line a challan, sent as an attachment.
+    ''' </summary>
+    Private Sub ChallanFile(ByVal context As HttpListenerContext, ByVal form As Specialized.NameValueCollection)
+        Dim day As Func(Of String, Date) = Function(p) New Date(CInt(form(p & "_YY")), CInt(form(p & "_MM")), CInt(form(p & "_DD")))
+        Dim from As Date = day("TAN_FROM_DT"), upTo As Date = day("TAN_TO_DT")
+        Dim lines As List(Of String) = Rows("challans.csv").Where(Function(r) r(0) = form("TAN_NO")).
+            Where(Function(r) Date.ParseExact(r(1), "ddMMyyyy", Nothing) >= from AndAlso Date.ParseExact(r(1), "ddMMyyyy", Nothing) <= upTo).
+            Select(Function(r) String.Join("^", r)).ToList()
+        If lines.Count = 0 Then
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("OLTAS", "<p>No records found for TAN " & form("TAN_NO") & "</p>")))
+            Return
+        End If
+        context.Response.AppendHeader("Content-Disposition", "attachment; filename=" & form("TAN_NO") & ".csi")
+        context.Response.AppendHeader("Vary", "Accept-Encoding")
+        Send(context, 200, "application/octet-stream", Encoding.ASCII.GetBytes(String.Join(vbCrLf, lines) & vbCrLf))
+    End Sub
+
+    Private Function EfilingLogin(ByVal s As PortalSession, ByVal message As String) As String
+        s.ViewState = Token(12)
+        Return Html("e-Filing Login", If(message = "", "", "<div class=""error"">" & message & "</div>") &
+                    "<form id=""Login"" name=""Login"" action=""/e-Filing/UserLogin/LoginHome.html"" onsubmit=""return true;"" method=""post"">" &
+                    "<input type=""hidden"" name=""requestId"" id=""Login_requestId"" value=""" & s.ViewState & """ />" &
+                    "<input type=""text"" name=""userName"" /><input type=""password"" name=""password"" /><input type=""text"" name=""captchaCode"" /></form>")
+    End Function
+
+    ''' <summary>The e-filing portal: login with captcha (efiling.csv: user, password, date of birth), TDS upload.</summary>
+    Private Function Efiling(ByVal page As String, ByVal post As Boolean, ByVal form As Specialized.NameValueCollection, ByVal s As PortalSession) As String
+        If page = "e-Filing/UserLogin/LoginHome.html" AndAlso Not post Then Return EfilingLogin(s, "")
+        If page = "e-Filing/UserLogin/LoginHome.html" Then
+            Dim account As String() = Rows("efiling.csv").FirstOrDefault(Function(r) r(0) = If(form("userName"), "").ToUpper() AndAlso r(1) = form("password") AndAlso r(2) = form("dateOfBirth"))
+            Dim captcha As String = s.Captcha
+            s.Captcha = Nothing
+            If form("requestId") <> s.ViewState OrElse captcha Is Nothing OrElse Not String.Equals(form("captchaCode"), captcha, StringComparison.OrdinalIgnoreCase) Then Return EfilingLogin(s, "Invalid Captcha Code")
+            If account Is Nothing Then Return EfilingLogin(s, "Invalid User ID / Password / Date of Birth")
+            s.Account = account
+            s.AuthCode = Token(16)
+            Return Html("Dashboard", "<div>Welcome " & account(0) & "</div>" & Hidden("requestId", s.AuthCode))
+        End If
+        If s.Account Is Nothing Then Return EfilingLogin(s, "Session expired, please login again")
+        Select Case page
+            Case "e-Filing/Services/UploadTdsParamValidate.html"
+                If form("requestId") <> s.AuthCode OrElse form("dedtrTan") <> s.Account(0) OrElse Not {"24Q", "26Q", "27Q", "27EQ"}.Contains(form("stmtParamater.formName")) Then
+                    Return Html("Upload TDS", "<div class=""error"">Invalid statement details</div>")
+                End If
+                s.AuthCode = Token(16)
+                Return Html("Upload TDS", "<form id=""UploadTdsReturn"" method=""post"" enctype=""multipart/form-data"">" & Hidden("formNameEVC", form("stmtParamater.formName")) &
+                            Hidden("sessionId", s.AuthCode) & "<input type=""file"" name=""sigFile"" id=""UploadTdsReturn_sigFileUploadBean_file"" /></form>")
+            Case "e-Filing/UserLogout.html"
+                s.Account = Nothing
+                Return Html("Logged out", "<p>You have been logged out</p>")
+        End Select
+        Return Html("Not Found", "<div class=""error"">Page not found</div>")
     End Function
 End Module
