@@ -6,8 +6,8 @@ namespace SolviNo
 {
     /// <summary>
     /// Sends the requests the pages make to the portals they name to the host set by the site's
-    /// appSetting "PortalBase" (the portal stand-ins on this machine), e.g.
-    /// https://www.tdscpc.gov.in/app/login.xhtml is asked of PortalBase + "www.tdscpc.gov.in/app/login.xhtml".
+    /// appSetting "PortalBase" (the portal stand-ins on this machine), as an HTTP proxy; a browser
+    /// is sent to PortalBase + host + path, e.g. PortalBase + "www.tdscpc.gov.in/app/login.xhtml".
     /// Without the setting the portals are asked directly.
     /// </summary>
     internal class PortalAddress : IWebRequestCreate
@@ -39,9 +39,12 @@ namespace SolviNo
             }
         }
 
+        /// <summary>The request goes by plain HTTP through PortalBase as its proxy, so its cookies stay the portal's.</summary>
         public WebRequest Create(Uri uri)
         {
-            return WebRequest.CreateDefault(new Uri(portalBase + uri.Host + uri.PathAndQuery));
+            WebRequest request = WebRequest.CreateDefault(new Uri("http://" + uri.Host + uri.PathAndQuery));
+            request.Proxy = new WebProxy(portalBase);
+            return request;
         }
 
         /// <summary>The address a portal page is asked of, for a browser that is sent to it.</summary>

@@ -1,6 +1,6 @@
 ' Stand-in for the tax portals the web site's pages call (TRACES at www.tdscpc.gov.in, and the
 ' www.google.com reachability check): one HTTP server on this machine. The site's appSetting
-' PortalBase sends https://host/path to http://localhost:8091/host/path. Pages are plain forms
+' PortalBase names it as the pages' proxy; a browser asks for http://localhost:8091/host/path. Pages are plain forms
 ' holding the fields the pages read; replies are computed from what is posted, against
 ' accounts.csv (user, password, TAN, name, category, PAN of the organisation), statements.csv
 ' (TAN, FY, quarter, form, token, BSR, date, challan serial, amount, then up to three deductee
@@ -31,7 +31,7 @@ Module Program
     Sub Main(ByVal args() As String)
         Accounts = Rows("accounts.csv")
         Dim listener As New HttpListener()
-        listener.Prefixes.Add("http://localhost:" & If(args.Length > 0, args(0), "8091") & "/")
+        listener.Prefixes.Add("http://*:" & If(args.Length > 0, args(0), "8091") & "/")
         listener.Start()
         Console.WriteLine("Portals stand-in listening")
         Do
@@ -65,7 +65,9 @@ Module Program
     End Function
 
     Private Sub Handle(ByVal context As HttpListenerContext)
-        Dim parts As String() = context.Request.Url.AbsolutePath.TrimStart("/"c).Split(New Char() {"/"c}, 2)
+        ' As a proxy the request names the portal's host; a browser asks for /host/path.
+        Dim address As String = If(context.Request.Url.Host = "localhost", "", context.Request.Url.Host & "/") & context.Request.Url.AbsolutePath.TrimStart("/"c)
+        Dim parts As String() = address.Split(New Char() {"/"c}, 2)
         Dim host As String = parts(0), page As String = If(parts.Length > 1, parts(1), "")
         Dim form As Specialized.NameValueCollection
         Using reader As New StreamReader(context.Request.InputStream)
@@ -87,6 +89,8 @@ Module Program
             Send(context, 200, "image/png", CaptchaImage(s.Captcha))
         ElseIf host = "www.tdscpc.gov.in" Then
             Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Traces(page, context.Request.HttpMethod = "POST", context.Request.QueryString, form, s)))
+        ElseIf host = "onlineservices.tin.nsdl.com" Then
+            Tin(context, page, id, form, s)
         ElseIf host = "incometaxindiaefiling.gov.in" Then
             Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Efiling(page, context.Request.HttpMethod = "POST", form, s)))
         ElseIf host = "tin.tin.nsdl.com" AndAlso page = "oltas/servlet/TanSearch" AndAlso form("submit") = "Download Challan file" Then
@@ -306,4 +310,95 @@ Module Program
         End Select
         Return Html("Not Found", "<div class=""error"">Page not found</div>")
     End Function
+
+    ''' <summary>
+    ''' A reply of the NSDL TIN site: eight headers, then the session cookie (the pages read the ninth
+    ''' header as the new session cookie), then the page.
+    ''' </summary>
+    Private Sub SendTin(ByVal context As HttpListenerContext, ByVal id As String, ByVal body As String)
+        For Each header As String In {"Cache-Control:no-cache", "Pragma:no-cache", "Expires:0", "X-Frame-Options:SAMEORIGIN", "X-Content-Type-Options:nosniff",
+                                      "X-XSS-Protection:1", "Content-Language:en-US", "P3P:CP=NOI"}
+            context.Response.AppendHeader(header.Split(":"c)(0), header.Substring(header.IndexOf(":"c) + 1))
+        Next
+        context.Response.AppendHeader("Set-Cookie", "JSESSIONID=" & id & "; Path=/")
+        Send(context, 200, "text/html", Encoding.UTF8.GetBytes(body))
+    End Sub
+
+    Private Function TinMenu(ByVal s As PortalSession) As String
+        Return "<a href=""/TIN/CommonKYC.do?ID=" & s.AuthCode & "&getName=ConsolidatedFileRequest"">Consolidated File Request</a> " &
+               "<a href=""/TIN/requestsAll.do?ID=" & s.AuthCode & "&getName=ByRequestNoAll"">Requests</a> <a href=""/TIN/Log-Off.do?ID=" & s.AuthCode & """>Log off</a>"
+    End Function
+
+    Private Function TinErrors(ByVal title As String, ByVal formName As String, ByVal message As String) As String
+        Return Html(title, "<p>Following errors occured while processing:</p><UL><li>" & message & "</li></UL><form name=""" & formName & """ method=""post""></form>")
+    End Function
+
+    ''' <summary>
+    ''' The NSDL TIN site: TAN login (tin.csv: user, password, TAN), the consolidated file request
+    ''' with its statement and challan checks (statements.csv) and Form 16 downloads (form16.csv:
+    ''' TAN, request number, type, sequence number, deductee PAN).
+    ''' </summary>
+    Private Sub Tin(ByVal context As HttpListenerContext, ByVal page As String, ByVal id As String, ByVal form As Specialized.NameValueCollection, ByVal s As PortalSession)
+        Dim query As Specialized.NameValueCollection = context.Request.QueryString
+        If page = "TIN/JSP/security/TanLogin.jsp" Then
+            context.Response.AppendHeader("Set-Cookie", "JSESSIONID=" & id & "; Path=/, NSC_TIN=" & Token(12) & "; Path=/, TS01=" & Token(12) & "; Path=/")
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("TAN Login", "<form name=""logonForm"" action=""/TIN/Login.do"" onsubmit=""return validate();"" method=""post"">" &
+                 "<input type=""text"" name=""userid"" /><input type=""password"" name=""password"" /><input type=""text"" name=""tan"" /></form>")))
+            Return
+        End If
+        If page = "TIN/Login.do" Then
+            Dim account As String() = Rows("tin.csv").FirstOrDefault(Function(r) r(0) = If(form("userid"), "").ToUpper() AndAlso r(1) = form("password") AndAlso r(2) = If(form("tan"), "").ToUpper())
+            If account Is Nothing Then
+                Send(context, 200, "text/html", Encoding.UTF8.GetBytes(TinErrors("LOGIN", "logonForm", "Invalid User ID / Password / TAN")))
+                Return
+            End If
+            s.Account = account
+            s.AuthCode = Token(8) & "sub01"
+            Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("Welcome", "<p>Welcome " & account(2) & "</p>" & TinMenu(s))))
+            Return
+        End If
+        If s.Account Is Nothing OrElse query("ID") <> s.AuthCode Then
+            SendTin(context, id, TinErrors("LOGIN", "logonForm", "Session expired, please login again"))
+            Return
+        End If
+        Select Case page
+            Case "TIN/CommonKYC.do", "TIN/requestsAll.do"
+                SendTin(context, id, Html("TIN", "<form name=""commonKYCValidateStatement"" method=""post""></form>" & TinMenu(s)))
+            Case "TIN/ValidateKYCDtls.do"
+                s.Statement = Rows("statements.csv").FirstOrDefault(Function(r) r(0) = s.Account(2) AndAlso r(4) = form("stmtRRRNo") AndAlso "Q" & r(2) = If(form("stmtPeriod"), "").ToUpper() AndAlso If(form("stmtFinyr"), "").StartsWith(r(1)))
+                If s.Statement Is Nothing Then
+                    SendTin(context, id, TinErrors("Statement", "commonKYCValidateStatement", "Invalid Token Number for the period and financial year"))
+                Else
+                    SendTin(context, id, Html("Challan details", "<form name=""commonKYCForm"" method=""post""></form>" & TinMenu(s)))
+                End If
+            Case "TIN/SubmitKYC.do"
+                Dim r As String() = s.Statement
+                Dim matches As Boolean = r IsNot Nothing AndAlso form("bsrCode") = r(5) AndAlso form("chalnSlNo") = r(7) AndAlso Amount(form("chalnAmt")) = Amount(r(8))
+                Dim deposited As Date
+                matches = matches AndAlso Date.TryParseExact(form("chalnDate"), "dd/MM/yyyy", Nothing, System.Globalization.DateTimeStyles.None, deposited) AndAlso deposited = Date.Parse(r(6), System.Globalization.CultureInfo.InvariantCulture)
+                For i As Integer = 1 To 3
+                    Dim pan As String = If(form("kycPan" & i), "").Trim()
+                    matches = matches AndAlso pan = r(7 + 2 * i) AndAlso (pan = "" OrElse Amount(form("kycAmt" & i)) = Amount(r(8 + 2 * i)))
+                Next
+                If Not matches Then
+                    SendTin(context, id, Html("KYC", "<div id=""KycFailed"">The challan or deductee details do not match the statement</div>" & TinMenu(s)))
+                Else
+                    RequestNumber += 1
+                    Console.WriteLine("request " & RequestNumber)
+                    SendTin(context, id, Html("KYC", "<center>Your request for the consolidated file is accepted. Request Number: " & RequestNumber & "</center><form name=""commonKYCRequestForm"" method=""post""></form>" & TinMenu(s)))
+                End If
+            Case "TIN/reqDownloadFile.do"
+                Dim found As String() = Rows("form16.csv").FirstOrDefault(Function(f) f(0) = s.Account(2) AndAlso f(1) = query("reqNo") AndAlso f(2) = query("reqType") AndAlso f(3) = query("form16SeqNo"))
+                If found Is Nothing Then
+                    SendTin(context, id, Html("Download", "<p>No file for this request</p>"))
+                    Return
+                End If
+                context.Response.AppendHeader("Content-Disposition", "attachment; filename=" & found(1) & "_" & found(3) & ".txt")
+                context.Response.AppendHeader("Vary", "Accept-Encoding")
+                Send(context, 200, "application/octet-stream", Encoding.ASCII.GetBytes("FORM 16" & vbCrLf & "TAN " & found(0) & vbCrLf & "PAN " & found(4) & vbCrLf & "Request " & found(1) & " (" & found(2) & ") certificate " & found(3) & vbCrLf))
+            Case Else
+                s.Account = Nothing
+                SendTin(context, id, Html("Logged off", "<p>You have logged off</p>"))
+        End Select
+    End Sub
 End Module
