@@ -70,8 +70,14 @@ Module Program
         Dim parts As String() = address.Split(New Char() {"/"c}, 2)
         Dim host As String = parts(0), page As String = If(parts.Length > 1, parts(1), "")
         Dim form As Specialized.NameValueCollection
-        Using reader As New StreamReader(context.Request.InputStream)
-            form = HttpUtility.ParseQueryString(reader.ReadToEnd())
+        Using reader As New StreamReader(context.Request.InputStream, Encoding.GetEncoding(28591))
+            Dim body As String = reader.ReadToEnd()
+            form = HttpUtility.ParseQueryString(If(If(context.Request.ContentType, "").StartsWith("multipart/"), "", body))
+            ' Multipart fields by name; a file part's value is its content, its name goes in name & ".filename".
+            For Each part As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(body, "Content-Disposition: form-data; name=""([^""]*)""(?:; filename=""([^""]*)"")?\r\n(?:Content-Type: [^\r]*\r\n)?\r\n(.*?)\r\n--", System.Text.RegularExpressions.RegexOptions.Singleline)
+                form(part.Groups(1).Value) = part.Groups(3).Value
+                If part.Groups(2).Success Then form(part.Groups(1).Value & ".filename") = part.Groups(2).Value
+            Next
         End Using
         Dim cookie As Cookie = context.Request.Cookies("JSESSIONID")
         Dim id As String = If(cookie Is Nothing OrElse Not Sessions.ContainsKey(cookie.Value), Nothing, cookie.Value)
@@ -304,6 +310,19 @@ Module Program
                 s.AuthCode = Token(16)
                 Return Html("Upload TDS", "<form id=""UploadTdsReturn"" method=""post"" enctype=""multipart/form-data"">" & Hidden("formNameEVC", form("stmtParamater.formName")) &
                             Hidden("sessionId", s.AuthCode) & "<input type=""file"" name=""sigFile"" id=""UploadTdsReturn_sigFileUploadBean_file"" /></form>")
+            Case "e-Filing/Services/UploadTdsReturn.html"
+                Dim signed As String() = System.Text.RegularExpressions.Regex.Split(If(form("stmtData"), ""), "##@##")
+                Dim problem As String = Nothing
+                If form("sessionId") <> s.AuthCode Then problem = "Invalid session"
+                If signed.Length <> 4 OrElse signed(0) <> s.Account(0) OrElse signed.Skip(1).Any(Function(v) v = "") Then problem = "The return is not signed with a valid DSC"
+                If Not If(form("file.filename"), "").ToUpper().EndsWith(".ZIP") OrElse Not form("file").StartsWith("PK") Then problem = "Please upload the return as a ZIP file"
+                If problem IsNot Nothing Then
+                    Return Html("Upload TDS", "<div class=""error"">" & problem & "</div><form id=""UploadTdsReturn"" method=""post"">" & Hidden("formNameEVC", form("formNameEVC")) & "</form>")
+                End If
+                RequestNumber += 1
+                Console.WriteLine("upload " & RequestNumber)
+                s.AuthCode = Token(16)
+                Return Html("Upload TDS", "<p>The TDS statement " & form("file.filename") & " is uploaded. Token Number " & RequestNumber & "</p>" & Hidden("sessionId", s.AuthCode))
             Case "e-Filing/UserLogout.html"
                 s.Account = Nothing
                 Return Html("Logged out", "<p>You have been logged out</p>")
