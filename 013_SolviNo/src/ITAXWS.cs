@@ -21,19 +21,7 @@ namespace ItaxWS
         /// <summary>Fetches the login captcha into sPath\tt.png, in the session of ccCookie. "OK", or the error.</summary>
         public string setCapcha(string sReferer, CookieContainer ccCookie, string sPath)
         {
-            try
-            {
-                Directory.CreateDirectory(sPath);
-                using (HttpWebResponse objResp = GetWebResponse(Portal + "/e-Filing/CreateCaptcha.do", sReferer, "GET", "image/png,image/*;q=0.8,*/*;q=0.5", ccCookie, null, null))
-                using (Stream binStream = objResp.GetResponseStream())
-                using (FileStream fs = new FileStream(Path.Combine(sPath, "tt.png"), FileMode.Create, FileAccess.Write))
-                    binStream.CopyTo(fs);
-                return "OK";
-            }
-            catch (Exception ex)
-            {
-                return "Error Occured While Resolving Url : " + reqUrl + "<br/>" + ex.Message;
-            }
+            return SaveCaptcha(Portal + "/e-Filing/CreateCaptcha.do", sReferer, "image/png,image/*;q=0.8,*/*;q=0.5", ccCookie, sPath);
         }
 
         /// <summary>

@@ -1,6 +1,5 @@
 using System;
 using System.Diagnostics;
-using System.IO;
 using System.Net;
 using System.Text.RegularExpressions;
 using System.Web;
@@ -103,19 +102,7 @@ namespace MDATDS
         public string setCapcha(CookieContainer ccCookie, string sUrlQuery, string sPath)
         {
             string sUrl = "https://www.tdscpc.gov.in/app/srv/GetCaptchaImg" + (string.IsNullOrEmpty(sUrlQuery) ? "" : "?" + sUrlQuery);
-            try
-            {
-                Directory.CreateDirectory(sPath);
-                using (HttpWebResponse objResp = GetWebResponse(sUrl, LoginPage, "GET", Accept, ccCookie, null, null))
-                using (Stream binStream = objResp.GetResponseStream())
-                using (FileStream fs = new FileStream(Path.Combine(sPath, "tt.png"), FileMode.Create, FileAccess.Write))
-                    binStream.CopyTo(fs);
-                return "OK";
-            }
-            catch (Exception ex)
-            {
-                return "Error Occured While Resolving Url : " + reqUrl + "<br/>" + ex.Message;
-            }
+            return SaveCaptcha(sUrl, LoginPage, Accept, ccCookie, sPath);
         }
 
         /// <summary>Logs in to TRACES in the session of ccCookie: "OK", or "Error:" and the portal's message.</summary>
