@@ -3,7 +3,6 @@ using System.Collections.Specialized;
 using System.IO;
 using System.Net;
 using System.Text;
-using System.Text.RegularExpressions;
 using System.Web;
 using SolviNo;
 
@@ -76,8 +75,7 @@ namespace ItaxWS
         /// <summary>The text of the first div with this class; empty when there is none.</summary>
         public string GetDivInnTEXTByClass(string sPageHtml, string sClass)
         {
-            Match m = Regex.Match(sPageHtml, "<div[^>]*class=\"" + Regex.Escape(sClass) + "\"[^>]*>(.*?)</div>", RegexOptions.IgnoreCase | RegexOptions.Singleline);
-            return m.Success ? HttpUtility.HtmlDecode(Regex.Replace(m.Groups[1].Value, "<[^>]*>", "")).Trim() : string.Empty;
+            return TextByClass(sPageHtml, "div", sClass);
         }
 
         /// <summary>

@@ -52,7 +52,7 @@ namespace SolviNo
         {
             string portalBase = ConfigurationManager.AppSettings["PortalBase"];
             Uri uri = new Uri(url);
-            return string.IsNullOrEmpty(portalBase) ? url : new PortalAddress(portalBase).portalBase + uri.Host + uri.PathAndQuery;
+            return string.IsNullOrEmpty(portalBase) ? url : portalBase.TrimEnd('/') + "/" + uri.Host + uri.PathAndQuery;
         }
     }
 }

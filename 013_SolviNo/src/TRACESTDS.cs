@@ -2,7 +2,6 @@ using System;
 using System.Diagnostics;
 using System.Net;
 using System.Text.RegularExpressions;
-using System.Web;
 using SolviNo;
 
 namespace MDATDS
@@ -79,8 +78,7 @@ namespace MDATDS
         /// <summary>The text of the span with this class (the portal's error message); empty when there is none.</summary>
         public string getSpanError(string sPageHtml, string sClass)
         {
-            Match m = Regex.Match(sPageHtml, "<span[^>]*class=\"" + Regex.Escape(sClass) + "\"[^>]*>(.*?)</span>", RegexOptions.IgnoreCase | RegexOptions.Singleline);
-            return m.Success ? HttpUtility.HtmlDecode(Regex.Replace(m.Groups[1].Value, "<[^>]*>", "")).Trim() : string.Empty;
+            return TextByClass(sPageHtml, "span", sClass);
         }
 
         /// <summary>The value of the chosen option of the select with this id (the first when none is chosen).</summary>

@@ -1,10 +1,11 @@
-' Stand-in for the tax portals the web site's pages call (TRACES at www.tdscpc.gov.in, and the
-' www.google.com reachability check): one HTTP server on this machine. The site's appSetting
-' PortalBase names it as the pages' proxy; a browser asks for http://localhost:8091/host/path. Pages are plain forms
-' holding the fields the pages read; replies are computed from what is posted, against
-' accounts.csv (user, password, TAN, name, category, PAN of the organisation), statements.csv
-' (TAN, FY, quarter, form, token, BSR, date, challan serial, amount, then up to three deductee
-' PAN/amount pairs) and pans.csv (PAN, name). Each captcha's code is printed on stdout.
+' Stand-in for the tax portals the web site's pages call (TRACES at www.tdscpc.gov.in, NSDL TIN
+' and OLTAS, e-filing, and the www.google.com / www.tin-nsdl.com reachability checks): one HTTP
+' server on this machine. The site's appSetting PortalBase names it as the pages' proxy; a
+' browser asks for http://localhost:8091/host/path. Pages are plain forms holding the fields the
+' pages read; replies are computed from what is posted, against accounts.csv (user, password,
+' TAN, name, category, PAN of the organisation), statements.csv (TAN, FY, quarter, form, token,
+' BSR, date, challan serial, amount, then up to three deductee PAN/amount pairs), pans.csv (PAN,
+' name), tin.csv, form16.csv, challans.csv and efiling.csv. Each captcha's code is printed on stdout.
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.IO
@@ -269,7 +270,10 @@ Module Program
         Dim day As Func(Of String, Date) = Function(p) New Date(CInt(form(p & "_YY")), CInt(form(p & "_MM")), CInt(form(p & "_DD")))
         Dim from As Date = day("TAN_FROM_DT"), upTo As Date = day("TAN_TO_DT")
         Dim lines As List(Of String) = Rows("challans.csv").Where(Function(r) r(0) = form("TAN_NO")).
-            Where(Function(r) Date.ParseExact(r(1), "ddMMyyyy", Nothing) >= from AndAlso Date.ParseExact(r(1), "ddMMyyyy", Nothing) <= upTo).
+            Where(Function(r)
+                      Dim deposited As Date = Date.ParseExact(r(1), "ddMMyyyy", Nothing)
+                      Return deposited >= from AndAlso deposited <= upTo
+                  End Function).
             Select(Function(r) String.Join("^", r)).ToList()
         If lines.Count = 0 Then
             Send(context, 200, "text/html", Encoding.UTF8.GetBytes(Html("OLTAS", "<p>No records found for TAN " & form("TAN_NO") & "</p>")))
