@@ -144,7 +144,7 @@ Public Class DwChFile
                 End If
                 TotalTransferdBytes += TransferdBytes : BytesLength -= TransferdBytes
             End While
-            Dim MyFileStream As New FileStream(SaveTo, FileMode.OpenOrCreate, FileAccess.Write) : MyFileStream.Write(ByteBuffer, 0, TotalTransferdBytes) : MyStream.Close() : MyFileStream.Close()
+            Dim MyFileStream As New FileStream(SaveTo, FileMode.Create, FileAccess.Write) : MyFileStream.Write(ByteBuffer, 0, TotalTransferdBytes) : MyStream.Close() : MyFileStream.Close()
 
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
