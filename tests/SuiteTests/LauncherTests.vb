@@ -20,4 +20,22 @@ Public Class LauncherTests
             File.Delete(Path.Combine(site, "echo.aspx"))
         End Try
     End Sub
+
+    <Test>
+    Public Sub WithIisSetItWritesTheBatchFileWhoseIisExpressServesThePageOnPort8084()
+        Dim ini As String = Path.Combine(PartOutput("001_WindowsApplication1"), "settings.ini")
+        Dim settings As String = File.ReadAllText(ini)
+        Dim opened As String = Path.Combine(Path.GetTempPath(), "launcher-iis-opened.html")
+        File.Delete(opened)
+        Try
+            File.WriteAllText(ini, settings.Replace("IIS=0", "IIS=1"))
+            RunProgram(Path.Combine(PartOutput("001_WindowsApplication1"), "WindowsApplication1.exe"),
+                       """Default.aspx?a=1"" ""JALRIVIA-TDS/TCS Downloads""", opened, 120000)
+            Assert.AreEqual("http://localhost:8084/Default.aspx?a=1", File.ReadAllText(opened & ".url").Trim())
+            StringAssert.Contains("name=""btnJustReq""", File.ReadAllText(opened))
+        Finally
+            File.WriteAllText(ini, settings)
+            Process.Start("pkill", "-f IISExpress.exe").WaitForExit()
+        End Try
+    End Sub
 End Class
