@@ -1,6 +1,7 @@
 ' Stand-in for the maker's SOAP service (lanlefen.in JALRIVIAService): answers the calls of 007's
-' proxy over HTTP on this machine, from accounts.csv (PAN, password, DOB, name, CA) and
-' challans.csv (TAN, date ddMMyyyy, BSR, serial, amount). Files are zipped or PDF-protected
+' proxy over HTTP on this machine, from accounts.csv (PAN, password, DOB, name, CA),
+' challans.csv (TAN, date ddMMyyyy, BSR, serial, amount) and receipts.csv (TAN, receipt number, form,
+' financial year, quarter, date filed). Files are zipped or PDF-protected
 ' with the passwords 007 opens them with.
 Imports System.IO
 Imports System.Net
@@ -68,11 +69,13 @@ Module Program
                 If Not found.Any() Then Return "No challans found for TAN " & v("Tan")
                 Return String.Join(vbCrLf, found.Select(Function(r) "BSR " & r(2) & "|Date " & r(1) & "|Serial " & r(3) & "|Amount " & r(4)))
             Case "JALRIVIAGetRRNReceipt"
-                If v("RRN").Length <> 15 OrElse Not v("RRN").All(AddressOf Char.IsDigit) Then Return "Invalid Receipt No " & v("RRN")
-                Return "Provisional Receipt|TAN " & v("Tan") & "|Receipt No " & v("RRN") & "|Status Accepted"
+                Dim receipt As String() = Rows("receipts.csv").FirstOrDefault(Function(r) r(0) = v("Tan") AndAlso r(1) = v("RRN"))
+                If receipt Is Nothing Then Return "No receipt " & v("RRN") & " found for TAN " & v("Tan")
+                Return "Provisional Receipt|TAN " & receipt(0) & "|Receipt No " & receipt(1) & "|Form " & receipt(2) & "|FY " & receipt(3) & "|Quarter " & receipt(4) & "|Filed " & receipt(5)
         End Select
         Dim account As String() = Login(v)
-        If account Is Nothing Then Return "Invalid Password or User ID"
+        ' The calls that answer a file answer a failed login with the bytes of the text.
+        If account Is Nothing Then Return If(operation.StartsWith("JALRIVIAGet26AS") OrElse operation = "JALRIVIAGetITRV_New", CObj(Encoding.UTF8.GetBytes("Invalid Password or User ID")), "Invalid Password or User ID")
         Dim dob As String = account(2).Replace("/", "")
         Select Case operation
             Case "JALRIVIAGetACK_New"

@@ -39,7 +39,8 @@ Public Class ServiceClientTests
     <TestCase(Ashok, "IT_HIST", "ASHOK KUMAR AGARWAL|Refund paid")>
     <TestCase(Ashok, "IT_CALIST", "CCCPC7777C|CHANDRA CHARTERED")>
     <TestCase("?P=CCCPC7777C#DOB=10/10/1970#Pas=capass", "IT_CLIENTLIST", "BBBPB5678B|BINA BOSE")>
-    <TestCase("?T=DELA12345B#FD=123456789012345", "FT_RECT", "Receipt No 123456789012345|Status Accepted")>
+    <TestCase("?T=DELA12345B#FD=240712300001234", "FT_RECT", "Receipt No 240712300001234|Form 26Q|FY 2024-25|Quarter Q1|Filed 31/07/2024")>
+    <TestCase("?T=DELA12345B#FD=240725600007890", "FT_RECT", "No receipt 240725600007890 found for TAN DELA12345B")>
     Public Sub TextModesWriteTheServiceAnswer(ByVal credentials As String, ByVal mode As String, ByVal expected As String)
         StringAssert.Contains(expected, RunMode(credentials, Path.Combine(work, mode & ".txt"), mode))
     End Sub
@@ -63,6 +64,21 @@ Public Class ServiceClientTests
         StringAssert.StartsWith("%PDF", opened)
         StringAssert.DoesNotContain("/Encrypt", opened)
         StringAssert.Contains("/Encrypt", IO.File.ReadAllText(file))
+    End Sub
+
+    <Test>
+    Public Sub WrongLoginInAFileModeShowsPasswordWrong()
+        Dim exe As String = Path.Combine(PartOutput("007_WindowsApplication1"), "WindowsApplication1.exe")
+        Using p As Process = StartProgram(exe, """" & Ashok.Replace("1980", "1981") & """ """ & Path.Combine(work, "wrong.zip") & """ IT_26AS")
+            Try
+                Assert.IsTrue(WaitForWindow("WindowsApplication1", 30000))
+                Threading.Thread.Sleep(1000)
+                Process.Start(New ProcessStartInfo("xdotool", "key Return") With {.UseShellExecute = False}).WaitForExit()
+                Assert.IsTrue(WaitForWindow("Password Wrong...", 30000))
+            Finally
+                p.Kill()
+            End Try
+        End Using
     End Sub
 
     <Test>
