@@ -75,7 +75,8 @@ Module Program
         End Select
         Dim account As String() = Login(v)
         ' The calls that answer a file answer a failed login with the bytes of the text.
-        If account Is Nothing Then Return If(operation.StartsWith("JALRIVIAGet26AS") OrElse operation = "JALRIVIAGetITRV_New", CObj(Encoding.UTF8.GetBytes("Invalid Password or User ID")), "Invalid Password or User ID")
+        Const Refused As String = "Invalid Password or User ID"
+        If account Is Nothing Then Return If(operation.StartsWith("JALRIVIAGet26AS") OrElse operation = "JALRIVIAGetITRV_New", CObj(Encoding.UTF8.GetBytes(Refused)), Refused)
         Dim dob As String = account(2).Replace("/", "")
         Select Case operation
             Case "JALRIVIAGetACK_New"
