@@ -2,10 +2,10 @@ Option Strict Off
 Option Explicit On 
 Public Class clsIniFile
 
-    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Long, ByVal lpFileName As String) As Long
-    Private Declare Function GetPrivateProfileSection Lib "kernel32" Alias "GetPrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpReturnedString As String, ByVal nSize As Long, ByVal lpFileName As String) As Long
-    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
-    Private Declare Function WritePrivateProfileSection Lib "kernel32" Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
+    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+    Private Declare Function GetPrivateProfileSection Lib "kernel32" Alias "GetPrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+    Private Declare Function WritePrivateProfileSection Lib "kernel32" Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     Private Const BufferSize As Long = 4096
 
     Private strIniFile As String
@@ -34,8 +34,8 @@ Public Class clsIniFile
 
 
     ''' <summary>
-    ''' Matches by substring, ignoring case. The first line containing strSection starts the search,
-    ''' then the first later line containing strKey is taken. Returns "" when the file is missing,
+    ''' Ignores case. The header line "[strSection]" starts the search, then the first later line
+    ''' whose name before its first "=" is strKey is taken. Returns "" when the file is missing,
     ''' nothing matches, or reading throws.
     ''' </summary>
     Public Function GetValue(ByVal strSection As String, ByVal strKey As String) As Object
@@ -55,22 +55,21 @@ Public Class clsIniFile
             End If
 
 
-            objStream = New System.IO.FileStream(strFile, IO.FileMode.Open)
+            objStream = New System.IO.FileStream(strFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             objReader = New System.IO.StreamReader(objStream)
 
             Do While objReader.Peek() > -1
                 strLine = objReader.ReadLine()
-                If InStr(1, strLine, strSection, CompareMethod.Text) <> 0 Then
-                    ' The scan does not stop at the next section header. Only a blank line or the
-                    ' end of the file ends it, since both "" and the Nothing from ReadLine compare
-                    ' equal to Nothing here.
+                If StrComp(Trim(strLine), "[" & strSection & "]", CompareMethod.Text) = 0 Then
+                    ' The next section header, a blank line or the end of the file ends the scan
+                    ' (both "" and the Nothing from ReadLine compare equal to Nothing here).
                     While True ' Read the entire section
                         strLine = objReader.ReadLine()
-                        If InStr(1, strLine, strKey, CompareMethod.Text) <> 0 Then
+                        If InStr(strLine, "=") <> 0 AndAlso StrComp(Trim(Left(strLine, InStr(strLine, "=") - 1)), strKey, CompareMethod.Text) = 0 Then
                             Lines = Split(strLine, "=")
                             Found = True
                             Exit Do
-                        ElseIf strLine = Nothing Then
+                        ElseIf strLine = Nothing OrElse Left(LTrim(strLine), 1) = "[" Then
                             Exit Do
                         End If
                     End While

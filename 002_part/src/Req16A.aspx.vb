@@ -136,8 +136,10 @@ Partial Public Class Req16A
                 webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
                 sReforgURL = sUrl
                 sUrl = webResponse.Headers!Location
+                webResponse.Close()
                 webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
                 strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
+                webResponse.Close()
             Catch generatedExceptionName As Exception
                 ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                 spnInfo.InnerText = ""
@@ -176,11 +178,14 @@ Partial Public Class Req16A
                     webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
                     sReforgURL = sUrl
                     sUrl = webResponse.Headers!Location
+                    webResponse.Close()
                     webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
                     sReforgURL = sUrl
                     sUrl = webResponse.Headers!Location
+                    webResponse.Close()
                     webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
                     strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
+                    webResponse.Close()
                 Catch generatedExceptionName As Exception
                     ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                     spnInfo.InnerText = ""
@@ -259,9 +264,11 @@ Partial Public Class Req16A
 
                         sReforgURL = sUrl
                         sUrl = webResponse.Headers!Location
+                        webResponse.Close()
                         webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
 
                         strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
+                        webResponse.Close()
                         ' On success only the myProfile block is shown. Any other reply is
                         ' rendered in full.
                         If strResponse.Contains("Download Request Confirmation") = True Then

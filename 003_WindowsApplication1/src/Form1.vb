@@ -51,6 +51,7 @@ Public Class Form1
         Dim ie As New SHDocVw.InternetExplorerClass
         Dim IE1 As SHDocVw.IWebBrowserApp = ie
         Dim IE2 As SHDocVw.IWebBrowserApp = ie
+        ie.Quit()
         Dim url As String = "https://onlineservices.tin.nsdl.com/etaxnew/tdsnontds.jsp"
         WB1.Navigate(url)
 

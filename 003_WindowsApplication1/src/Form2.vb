@@ -64,8 +64,11 @@ Public Class Form2
         s.WriteLine(S1)
         s.Close()
         fsz.Close()
-        Process.Start(strIniFile)
+        ' The batch runs in the program's folder, where a.txt is looked for below.
+        Process.Start(New ProcessStartInfo(strIniFile) With {.WorkingDirectory = Application.StartupPath})
         Me.Cursor = Cursors.WaitCursor
+        ' Shown before the wait, so the form paints and its Close button answers while it lasts.
+        Me.Show()
         'get the status from the txt file
 
         On Error GoTo 30
@@ -90,6 +93,11 @@ Public Class Form2
             Exit Sub
         End If
 30:     fi1 = Nothing
+        ' Ends the handling of an error, so a later one jumps to 30 again; then the form's messages
+        ' are handled and the check pauses before it repeats.
+        On Error GoTo -1
+        Application.DoEvents()
+        Threading.Thread.Sleep(100)
         ' A fresh FileInfo is needed because FileInfo caches Exists, so the old instance would
         ' never see a.txt appear.
         fi1 = New IO.FileInfo(strOPFile)

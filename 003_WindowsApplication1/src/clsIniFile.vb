@@ -9,20 +9,20 @@ Public Class clsIniFile
        "kernel32" Alias "GetPrivateProfileStringA" _
        (ByVal lpApplicationName As String, _
        ByVal lpKeyName As String, ByVal lpDefault As String, _
-       ByVal lpReturnedString As String, ByVal nSize As Long, _
-       ByVal lpFileName As String) As Long
+       ByVal lpReturnedString As String, ByVal nSize As Integer, _
+       ByVal lpFileName As String) As Integer
     Private Declare Function GetPrivateProfileSection Lib _
        "kernel32" Alias "GetPrivateProfileSectionA" _
        (ByVal lpAppName As String, ByVal lpReturnedString As String, _
-       ByVal nSize As Long, ByVal lpFileName As String) As Long
+       ByVal nSize As Integer, ByVal lpFileName As String) As Integer
     Private Declare Function WritePrivateProfileString Lib _
        "kernel32" Alias "WritePrivateProfileStringA" _
        (ByVal lpApplicationName As String, ByVal lpKeyName As String, _
-       ByVal lpString As String, ByVal lpFileName As String) As Long
+       ByVal lpString As String, ByVal lpFileName As String) As Integer
     Private Declare Function WritePrivateProfileSection Lib _
        "kernel32" Alias "WritePrivateProfileSectionA" _
        (ByVal lpAppName As String, ByVal lpString As String, _
-       ByVal lpFileName As String) As Long
+       ByVal lpFileName As String) As Integer
 
     ' The maximum number of characters in a section string'
     Private Const BufferSize As Long = 4096
@@ -82,22 +82,19 @@ Public Class clsIniFile
 
             ' File Reading'
             Dim aFile As New System.IO.FileStream(strPath, _
-              IO.FileMode.Open)
+              IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             Dim sr As New System.IO.StreamReader(aFile)
 
             ' Loop Until Appropriate Section and Key Found'
             Do While sr.Peek > -1
                 Dim strText As String = sr.ReadLine()
 
-                ' Matching is a case-insensitive substring test, so the first line that merely
-                ' contains the section text starts the key search, with or without brackets.
-                If InStr(1, strText, strSection, CompareMethod.Text) <> 0 Then
+                ' The key search starts at the section's header line, "[strSection]" in any case.
+                If StrComp(Trim(strText), "[" & strSection & "]", CompareMethod.Text) = 0 Then
                     Do
                         strText = sr.ReadLine
-                        ' Also a substring test: the first line in the section containing the key
-                        ' text wins, so a key whose name appears inside an earlier line is
-                        ' shadowed.
-                        If InStr(1, strText, strKey, CompareMethod.Text) <> 0 Then
+                        ' The line whose name before its first "=" is strKey, in any case.
+                        If InStr(strText, "=") <> 0 AndAlso StrComp(Trim(Left(strText, InStr(strText, "=") - 1)), strKey, CompareMethod.Text) = 0 Then
                             ' Only the text between the first and second "=" is returned:
                             ' "NAME=A=B" gives "A", and spaces around "=" are kept.
                             arrRetStrings = Split(strText, "=")
@@ -105,9 +102,10 @@ Public Class clsIniFile
                             Exit Do
                         End If
 
-                        ' A blank line, or end of file (ReadLine gives Nothing, which compares
-                        ' equal to vbNullString), ends the search in this section.
-                        If strText = vbNullString Then
+                        ' A blank line, the next section's header, or end of file (ReadLine gives
+                        ' Nothing, which compares equal to vbNullString), ends the search in this
+                        ' section.
+                        If strText = vbNullString OrElse Left(LTrim(strText), 1) = "[" Then
                             Exit Do
                         End If
                     Loop

@@ -159,8 +159,9 @@ Public Class MDATracesLogin
                     End If
                     Dim sVal(0) As Char, sValS() As String
                     sVal(0) = "$"
-                    sValS = sPans.Split(sVal)
-                    Dim sValS1() As String = sAmts.Split(sVal)
+                    ' Two more "$" give the missing PANs and amounts as empty, when fewer than three are listed.
+                    sValS = (sPans & "$$").Split(sVal)
+                    Dim sValS1() As String = (sAmts & "$$").Split(sVal)
                     sPan1 = Trim(sValS.GetValue(0))
                     sPan2 = Trim(sValS.GetValue(1))
                     sPan3 = Trim(sValS.GetValue(2))
@@ -203,7 +204,7 @@ Public Class MDATracesLogin
                 ElseIf hdnPview.Value.Contains("SpDown") Then
                     Dim sVal(0) As Char, sValS() As String
                     sVal(0) = "$"
-                    sValS = hdnPview.Value.Split(sVal)
+                    sValS = (hdnPview.Value & "$$$$").Split(sVal)
                     'Fy,Type,TAN,Status,FileId
                     Dim sFy As String = Trim(sValS.GetValue(0))
                     Dim sTyp As String = Trim(sValS.GetValue(1))
@@ -219,7 +220,7 @@ Public Class MDATracesLogin
                 ElseIf hdnPview.Value.Contains("PList") Then
                     Dim sVal(0) As Char, sValS() As String
                     sVal(0) = "$"
-                    sValS = hdnPview.Value.Split(sVal)
+                    sValS = (hdnPview.Value & "$").Split(sVal)
                     Session("PlistPath") = sValS(1).Trim()
                     hdnPview.Value = "Plist"
 
@@ -257,6 +258,7 @@ Public Class MDATracesLogin
                 Dim binStream As Stream = objResp.GetResponseStream()
                 'Creating image 
                 ReadCapchaFile(binStream, iImageFileSize)
+                objResp.Close()
                 Panel1.Visible = True
                 spnInfo.InnerText = ""
                 Exit Sub
@@ -273,6 +275,7 @@ Public Class MDATracesLogin
                 Dim binStream As Stream = objResp.GetResponseStream()
                 'Creating image 
                 ReadCapchaFile(binStream, iImageFileSize)
+                objResp.Close()
                 Response.Flush()
                 Exit Sub
             End If
@@ -284,11 +287,11 @@ Public Class MDATracesLogin
         End Try
 
         sPostString = String.Empty
-        sPostString += "username=" + hdnU.Value.Trim
-        sPostString += "&j_username=" + hdnU.Value.Trim + "%5E" + hdnT.Value.Trim
-        sPostString += "&j_password=" + hdnP.Value.Trim.Replace("&", "%26").Replace("#", "%23")
-        sPostString += "&j_tanPan=" + hdnT.Value.Trim
-        sPostString += "&j_captcha=" + hdn1.Value.Trim
+        sPostString += "username=" + HttpUtility.UrlEncode(hdnU.Value.Trim)
+        sPostString += "&j_username=" + HttpUtility.UrlEncode(hdnU.Value.Trim + "^" + hdnT.Value.Trim)
+        sPostString += "&j_password=" + HttpUtility.UrlEncode(hdnP.Value.Trim)
+        sPostString += "&j_tanPan=" + HttpUtility.UrlEncode(hdnT.Value.Trim)
+        sPostString += "&j_captcha=" + HttpUtility.UrlEncode(hdn1.Value.Trim)
         sPostString += "&clickLogin=Go"
         sRefUrl = "https://www.tdscpc.gov.in/app/login.xhtml"
         sPostUrl = "https://www.tdscpc.gov.in/app/j_security_check"

@@ -105,9 +105,12 @@ Partial Public Class PanVerification
                         sStr = sPageHtml.Substring(iPos - 1, 6)
                         iPos = iPos - 1
                     Catch
+                        ' The page's start is reached with no table before the class: nothing is found.
+                        iPos = -1
+                        Exit Do
                     End Try
                 Loop Until sStr.ToUpper = "<TABLE"
-                iEPos = sPageHtml.IndexOf("</table>", iPos)
+                If iPos >= 0 Then iEPos = sPageHtml.IndexOf("</table>", iPos)
             End If
             If iPos >= 0 AndAlso iEPos >= 0 Then
                 sRetVal = sPageHtml.Substring(iPos, iEPos - iPos)

@@ -57,6 +57,10 @@ Partial Public Class DownAll
         Dim sError As String = ObjM.ChkInternet()
         If sError <> "OK" Then
             sBaseRes = "{""page"":""E"",""Error"":""You are not Connected to Internet.Please check your Internet Connection to use Online Activities...""}"
+            Response.Clear()
+            Response.ContentType = "application/json"
+            HttpContext.Current.Response.Write(sBaseRes)
+            Response.[End]()
             Exit Sub
         End If
 
@@ -79,6 +83,7 @@ Partial Public Class DownAll
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", ccCookie, Nothing, Nothing)
             Session("Cc") = ccCookie
         Catch generatedExceptionName As Exception
+            Session("Cc") = ccCookie
             sBaseRes = "{""page"":""E"",""Error"":""Error Occured While Resolving Url""}"
         End Try
         Response.Clear()
@@ -109,7 +114,14 @@ Partial Public Class DownAll
             Dim filedata As Byte() = Nothing
             Dim length As Integer = Convert.ToInt32(HttpWResp.ContentLength)
             Using reader As New BinaryReader(HttpWResp.GetResponseStream())
-                filedata = reader.ReadBytes(length)
+                If length >= 0 Then
+                    filedata = reader.ReadBytes(length)
+                Else
+                    ' Without a length (a chunked reply, -1) the whole stream is read.
+                    Dim ms As New MemoryStream()
+                    reader.BaseStream.CopyTo(ms)
+                    filedata = ms.ToArray()
+                End If
             End Using
 
             Dim sFile As String = sFileName
@@ -117,12 +129,13 @@ Partial Public Class DownAll
 
             Response.ContentType = "application/zip"
             Response.AddHeader("Content-Disposition", "attachment;filename=" + sFile)
-            Response.AddHeader("Content-Length", HttpWResp.ContentLength.ToString())
+            Response.AddHeader("Content-Length", filedata.Length.ToString())
             Response.AddHeader("Connection", "Keep-Alive")
             Response.BinaryWrite(filedata)
             Response.Flush()
             Response.[End]()
         Catch generatedExceptionName As Exception
+            If HttpWResp IsNot Nothing Then HttpWResp.Close()
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub

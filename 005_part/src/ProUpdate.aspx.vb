@@ -76,14 +76,14 @@ Partial Public Class ProUpdate
 
         sPostString &= "categoryOfOrg=" & sOrgCat
         sPostString &= "&PANOfOrg=" + sPanOrg
-        sPostString &= "&PAN=" + sPan.Trim()
-        sPostString &= "&dtofbirth=" + sDob.Trim()
-        sPostString &= "&designation=" + sDesig.Trim()
-        sPostString &= "&new_password=" + sNPwd.Trim()
-        sPostString &= "&confirm_password=" + sNPwd.Trim()
+        sPostString &= "&PAN=" + HttpUtility.UrlEncode(sPan.Trim())
+        sPostString &= "&dtofbirth=" + HttpUtility.UrlEncode(sDob.Trim())
+        sPostString &= "&designation=" + HttpUtility.UrlEncode(sDesig.Trim())
+        sPostString &= "&new_password=" + HttpUtility.UrlEncode(sNPwd.Trim())
+        sPostString &= "&confirm_password=" + HttpUtility.UrlEncode(sNPwd.Trim())
         sPostString &= "&countryCode=%2B91"
-        sPostString &= "&mobNo=" + sMob.Trim()
-        sPostString &= "&emailId=" + sEmail.Trim()
+        sPostString &= "&mobNo=" + HttpUtility.UrlEncode(sMob.Trim())
+        sPostString &= "&emailId=" + HttpUtility.UrlEncode(sEmail.Trim())
         sPostString &= "&proceed=Proceed"
         sPostString &= "&deamProfileForm_SUBMIT=1"
         sPostString &= "&javax.faces.ViewState=" + sVs
@@ -119,7 +119,10 @@ Partial Public Class ProUpdate
                     Exit Sub
                 End If
 
-
+            Else
+                ' The portal sent its profile form back: the details were refused, as its page says.
+                spnInfo.InnerText = ""
+                ShowOutput(sBaseRes)
             End If
 
         Catch generatedExceptionName As Exception

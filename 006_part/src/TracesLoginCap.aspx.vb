@@ -193,8 +193,9 @@ Public Class MDATracesLogin
                     Dim aryP1 As Array
                     Dim aryA1 As Array
 
-                    aryP1 = sp123.Split(Fpan)
-                    aryA1 = sa123.Split(Fpan)
+                    ' Two more "$" give the missing PANs and amounts as empty, when fewer than three are listed.
+                    aryP1 = (sp123 & "$$").Split(Fpan)
+                    aryA1 = (sa123 & "$$").Split(Fpan)
 
                     sp1 = Trim(aryP1.GetValue(0))
                     sp2 = Trim(aryP1.GetValue(1))
@@ -241,7 +242,7 @@ Public Class MDATracesLogin
                     Dim sAgnm As String
                     Dim sFyr As String
                     Dim smode As String
-                    aryDwn = hdnPview.Value.Split(sbDwn)
+                    aryDwn = (hdnPview.Value & "$$$$").Split(sbDwn)
                     sTag = Trim(aryDwn.GetValue(0))
                     sPrno = Trim(aryDwn.GetValue(1))
                     sAgnm = Trim(aryDwn.GetValue(2))
@@ -258,14 +259,14 @@ Public Class MDATracesLogin
                     Dim sbDwn() As Char = {"$"}
 
                     Dim aryDwn() As String
-                    aryDwn = hdnPview.Value.Split(sbDwn)
+                    aryDwn = (hdnPview.Value & "$").Split(sbDwn)
                     Session("PlistPath") = aryDwn(1).Trim
                     hdnPview.Value = "Plist"
                 ElseIf hdnPview.Value.Contains("UnConCh") And hdnPview.Value <> "" Then
                     Dim sbDwn() As Char = {"$"}
 
                     Dim aryDwn() As String
-                    aryDwn = hdnPview.Value.Split(sbDwn)
+                    aryDwn = (hdnPview.Value & "$").Split(sbDwn)
                     Session("ppath") = aryDwn(1).Trim
                     hdnPview.Value = "UnConCh"
                 End If

@@ -222,8 +222,9 @@ LLL:
         W1.Close()
         F1.Close()
         End
-' Any error ends the program with no message.
+' Any error is shown, then the program ends.
 L0:
+        MsgBox(Err.Number & " " & Err.Description)
         End
 
     End Sub

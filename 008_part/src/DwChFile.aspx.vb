@@ -50,12 +50,14 @@ Public Class DwChFile
             Dim request As HttpWebRequest = CType(WebRequest.Create("https://www.tin-nsdl.com"), HttpWebRequest)
             request.Timeout = 30000
             Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+            response.Close()
             request.Abort()
         Catch
             Return "You are not Connected to Internet.Please check your Internet Connection to use Online Activities..."
         End Try
 
-        If a1 <> "" And a2 <> "" And a3 <> "" Then
+        ' Each date is ddMMyyyy, so at least eight characters.
+        If a1 <> "" And Len(a2) >= 8 And Len(a3) >= 8 Then
             Return "OK"
         Else
             Return "Some Information Missing. Please make sure you have entered Correct Information "
@@ -143,10 +145,16 @@ Public Class DwChFile
                     Exit While
                 End If
                 TotalTransferdBytes += TransferdBytes : BytesLength -= TransferdBytes
+                ' A full buffer is doubled, so a file of any size is read whole.
+                If BytesLength = 0 Then Array.Resize(ByteBuffer, ByteBuffer.Length * 2) : BytesLength = ByteBuffer.Length - TotalTransferdBytes
             End While
-            Dim MyFileStream As New FileStream(SaveTo, FileMode.Create, FileAccess.Write) : MyFileStream.Write(ByteBuffer, 0, TotalTransferdBytes) : MyStream.Close() : MyFileStream.Close()
+            Using MyFileStream As New FileStream(SaveTo, FileMode.Create, FileAccess.Write)
+                MyFileStream.Write(ByteBuffer, 0, TotalTransferdBytes)
+            End Using
+            MyStream.Close()
 
         Catch
+            If ResStr IsNot Nothing Then ResStr.Close()
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub

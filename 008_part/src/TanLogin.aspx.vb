@@ -115,8 +115,9 @@ Public Class TanLogin
 
       Dim splitData As Char() = New Char(0) {}
       splitData(0) = "$"c
-      strarry1 = a11.Split(splitData)
-      strarry2 = a12.Split(splitData)
+      ' Two more "$" give the missing PANs and amounts as empty, when fewer than three (or none) are listed.
+      strarry1 = (a11 & "$$").Split(splitData)
+      strarry2 = (a12 & "$$").Split(splitData)
 
       P1 = Trim(CStr(strarry1.GetValue(0)))
       P2 = Trim(CStr(strarry1.GetValue(1)))
@@ -125,17 +126,17 @@ Public Class TanLogin
       Amt2 = Trim(CStr(strarry2.GetValue(1)))
       Amt3 = Trim(CStr(strarry2.GetValue(2)))
 
-      If a4.Length <> 15 Then
+      If Len(a4) <> 15 Then
         ShowOutput("<center><b><span class=""clsRed"">Invalid Provisional Receipt Number(Token No.)</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
         Exit Sub
       End If
 
-      If a7.Length <> 7 Then
+      If Len(a7) <> 7 Then
         ShowOutput("<center><b><span class=""clsRed"">Invalid BSR Code...<br/>Please check the BSR code of the bank branch through which remittance is made</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
         Exit Sub
       End If
 
-      If a9.Length <> 10 Then
+      If Len(a9) <> 10 Then
         ShowOutput("<center><b><span class=""clsRed"">Invalid Date of Deposit</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
         Exit Sub
       End If
@@ -164,6 +165,7 @@ Public Class TanLogin
       Dim request As HttpWebRequest = CType(WebRequest.Create("http://www.google.com"), HttpWebRequest)
       request.Timeout = 30000
       Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+      response.Close()
       request.Abort()
     Catch
       Return "You are not Connected to Internet.Please check your Internet Connection to use Online Activities..."
@@ -194,9 +196,9 @@ Public Class TanLogin
     sPostString = sPostString + "&usecertificate=false"
     sPostString = sPostString + "&signature="
     sPostString = sPostString + "&userType=USR2"
-    sPostString = sPostString + "&userid=" + UId.Trim()
-    sPostString = sPostString + "&password=" + passwrd.Trim().Replace("&", "%26").Replace("#", "%23")
-    sPostString = sPostString + "&tan=" + TAN.Trim()
+    sPostString = sPostString + "&userid=" + Server.UrlEncode(UId.Trim())
+    sPostString = sPostString + "&password=" + Server.UrlEncode(passwrd.Trim())
+    sPostString = sPostString + "&tan=" + Server.UrlEncode(TAN.Trim())
     sPostString = sPostString + "&submit=Submit"
 
     Try
@@ -215,9 +217,15 @@ Public Class TanLogin
     Dim matchCollections As CookieCollection = ccCookie.GetCookies(New Uri(GetPostUrl))
 
 
-    GetRespCookie = matchCollections.Item(0).ToString
-    GetRespCookie1 = matchCollections.Item(1).ToString
-    GetRespCookie2 = matchCollections.Item(2).ToString
+    Try
+      GetRespCookie = matchCollections.Item(0).ToString
+      GetRespCookie1 = matchCollections.Item(1).ToString
+      GetRespCookie2 = matchCollections.Item(2).ToString
+    Catch
+      ' The site did not set its three session cookies: the login did not go through.
+      ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+      Exit Sub
+    End Try
 
     GetWorkingCookie = GetRespCookie + ";" + GetRespCookie1 + ";" + GetRespCookie2
 
@@ -228,15 +236,20 @@ Public Class TanLogin
 
     Try
       ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", GetWorkingCookie, Nothing, Nothing)
-      sTestCookie = CType(ResStr1.Headers, System.Collections.Specialized.NameValueCollection).Item(8).ToString
+      sTestCookie = ResStr1.Headers("Set-Cookie").ToString
       webStuff1 = (New StreamReader(ResStr1.GetResponseStream)).ReadToEnd()
+      ResStr1.Close()
 
       GetWorkingCookie = sTestCookie + ";" + GetRespCookie1 + ";" + GetRespCookie2
       sTestcode = ObjM.getcode(webStuff1)
 
     Catch
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
-      ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      Try
+        ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+        ResStr1.Close()
+      Catch
+      End Try
       ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
       Exit Sub
     End Try
@@ -252,15 +265,20 @@ Public Class TanLogin
 
     Try
       ResStr1 = ObjM.GetWebResponse1(GetPostUrl, sReference, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, "application/x-www-form-urlencoded", sPostString)
-      sTestCookie = CType(ResStr1.Headers, System.Collections.Specialized.NameValueCollection).Item(8).ToString
+      sTestCookie = ResStr1.Headers("Set-Cookie").ToString
       webStuff1 = (New StreamReader(ResStr1.GetResponseStream)).ReadToEnd()
+      ResStr1.Close()
 
       GetWorkingCookie = sTestCookie + ";" + GetRespCookie1 + ";" + GetRespCookie2
       sTestcode = ObjM.getcode(webStuff1)
     Catch
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
       GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/CommonKYC.do?ID=" + sTestcode + "&getName=ConsolidatedFileRequest"
-      ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      Try
+        ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+        ResStr1.Close()
+      Catch
+      End Try
       ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
       Exit Sub
     End Try
@@ -269,6 +287,7 @@ Public Class TanLogin
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
       GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/CommonKYC.do?ID=" + sTestcode + "&getName=ConsolidatedFileRequest"
       ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      ResStr1.Close()
 
       ResponseStringUL = ObjM.getUL(webStuff1, "commonKYCValidateStatement")
       ShowOutput("<center><b><span class=""clsRed"">Following errors occured while processing:<br/>" + ResponseStringUL + "</span></b><br /><br /><center><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -293,15 +312,20 @@ Public Class TanLogin
 
     Try
       ResStr1 = ObjM.GetWebResponse1(GetPostUrl, sReference, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, "application/x-www-form-urlencoded", sPostString)
-      sTestCookie = CType(ResStr1.Headers, System.Collections.Specialized.NameValueCollection).Item(8).ToString
+      sTestCookie = ResStr1.Headers("Set-Cookie").ToString
       webStuff1 = (New StreamReader(ResStr1.GetResponseStream)).ReadToEnd()
+      ResStr1.Close()
 
       GetWorkingCookie = sTestCookie + ";" + GetRespCookie1 + ";" + GetRespCookie2
       sTestcode = ObjM.getcode(webStuff1)
     Catch
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
       GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/ValidateKYCDtls.do?ID=" + sTestcode + "&type=ConsolidatedFileRequest"
-      ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      Try
+        ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+        ResStr1.Close()
+      Catch
+      End Try
       ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
       Exit Sub
     End Try
@@ -310,6 +334,7 @@ Public Class TanLogin
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
       GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/ValidateKYCDtls.do?ID=" + sTestcode + "&type=ConsolidatedFileRequest"
       ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      ResStr1.Close()
       ResponseStringUL = ObjM.getUL(webStuff1, "commonKYCForm")
       ShowOutput("<center><b><span class=""clsRed"">Following errors occured while processing:<br/>" + ResponseStringUL + "</span></b><br /><br /><center><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
       Exit Sub
@@ -319,6 +344,7 @@ Public Class TanLogin
       sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
       GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/ValidateKYCDtls.do?ID=" + sTestcode + "&type=ConsolidatedFileRequest"
       ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+      ResStr1.Close()
 
       ResponseStringUL = ObjM.GetDivInnTEXT(webStuff1, "KycFailed")
       ShowOutput("<center><b><span class=""clsRed"">Following errors occured while processing:<br/>" + ResponseStringUL + "</span></b><br /><br /><center><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -328,6 +354,7 @@ Public Class TanLogin
     sReference = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" + sTestcode
     GetPostUrl = "https://onlineservices.tin.nsdl.com/TIN/SubmitKYC.do?ID=" + sTestcode + "&type=CommonKYC"
     ResStr1 = ObjM.GetWebResponse1(sReference, GetPostUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", GetWorkingCookie, Nothing, Nothing)
+    ResStr1.Close()
 
     ResponseStringRes1 = ObjM.getRefNO(webStuff1, "commonKYCRequestForm")
     ShowOutput("<center><b>" + ResponseStringRes1 + "</b><br /><br /><center><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")

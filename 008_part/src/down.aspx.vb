@@ -44,6 +44,7 @@ Partial Class down
             Dim objRequest As HttpWebRequest = WebRequest.Create("https://www.tin-nsdl.com")
             objRequest.Timeout = 30000
             Dim objResponse As HttpWebResponse = objRequest.GetResponse()
+            objResponse.Close()
             objRequest.Abort() 'This releases the connection
         Catch
             ShowOutput("<center><b><span class=""clsRed"">You are not Connected to Internet.Please check your Internet Connection to use Online Activities...</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -99,22 +100,34 @@ Partial Class down
             Return
         End If
         Dim cc As CookieCollection = ccCookie.GetCookies(New Uri(sPostURL))
-        sCookie = ((cc(0)).ToString())
-        sCookie1 = ((cc(1)).ToString())
-        sCookie2 = ((cc(2)).ToString())
+        Try
+            sCookie = ((cc(0)).ToString())
+            sCookie1 = ((cc(1)).ToString())
+            sCookie2 = ((cc(2)).ToString())
+        Catch
+            ' The site did not set its three session cookies: the login did not go through.
+            ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
+            Return
+        End Try
         sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
         id = ObjM.getcode(sHtml)
         Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
         Try
             objResp1 = ObjM.GetWebResponse1(Rurl, sPostURL, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sRef, Nothing, Nothing)
-            sCookie = (objResp1.Headers(8)).ToString()
+            sCookie = (objResp1.Headers("Set-Cookie")).ToString()
             sHtml = New StreamReader(objResp1.GetResponseStream()).ReadToEnd()
+            objResp1.Close()
             sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
             id = ObjM.getcode(sHtml)
         Catch
             sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
             Rurl = sPostURL
-            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+            If objResp1 IsNot Nothing Then objResp1.Close()
+            Try
+                objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+                objResp1.Close()
+            Catch
+            End Try
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             Return
         End Try
@@ -144,15 +157,22 @@ Partial Class down
                 End If
                 length += read
                 toRead -= read
+                ' A full buffer is doubled, so a file of any size is read whole.
+                If toRead = 0 Then Array.Resize(bytes, bytes.Length * 2) : toRead = bytes.Length - length
             Loop
-            Dim writeStream As New System.IO.FileStream(strDownloadPath, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-            writeStream.Write(bytes, 0, length)
+            Using writeStream As New System.IO.FileStream(strDownloadPath, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                writeStream.Write(bytes, 0, length)
+            End Using
             stream.Close()
-            writeStream.Close()
         Catch
             sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
             Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
-            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+            If objResp1 IsNot Nothing Then objResp1.Close()
+            Try
+                objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+                objResp1.Close()
+            Catch
+            End Try
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             Return
         End Try
@@ -161,6 +181,7 @@ Partial Class down
         sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
         Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
         objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+        objResp1.Close()
         ShowOutput("<center><span class=""clsRed"">Download Complete..<br /><br />Your Downloaded File Path -->>  <b>" & strDownloadPath & "</b></span><br /><br /><center><input type=""button"" value=""Go Back"" onClick=""history.back();"" /></center>")
 
 

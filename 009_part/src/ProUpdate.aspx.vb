@@ -20,8 +20,9 @@ Partial Class ProUpdate
             If Not Request.Params("U") Is Nothing AndAlso Request.Params("U").Trim() <> "" Then
                 hdnUsrId.Value = Request.Params("U").Trim().ToUpper()
             End If
+            ' The passwords stay on the server, in the session, and are not written into the page.
             If Not Request.Params("P") Is Nothing AndAlso Request.Params("P").Trim() <> "" Then
-                hdnPwd.Value = Request.Params("P").Trim()
+                Session("ProUpdPwd") = Request.Params("P").Trim()
             End If
             If Not Request.Params("PAN") Is Nothing AndAlso Request.Params("PAN").Trim() <> "" Then
                 hdnPan.Value = Request.Params("PAN").Trim().ToUpper()
@@ -33,7 +34,7 @@ Partial Class ProUpdate
                 hdnDesig.Value = Request.Params("DESIG").Trim()
             End If
             If Not Request.Params("NPwd") Is Nothing AndAlso Request.Params("NPwd").Trim() <> "" Then
-                hdnNwPwd.Value = Request.Params("NPwd").Trim()
+                Session("ProUpdNPwd") = Request.Params("NPwd").Trim()
             End If
 
             If Not Request.Params("Mob") Is Nothing AndAlso Request.Params("Mob").Trim() <> "" Then
@@ -72,6 +73,7 @@ Partial Class ProUpdate
             Dim oRequest As HttpWebRequest = DirectCast(WebRequest.Create("http://www.google.com"), HttpWebRequest)
             oRequest.Timeout = 30000
             Dim oResponse As HttpWebResponse = DirectCast(oRequest.GetResponse(), HttpWebResponse)
+            oResponse.Close()
             oRequest.Abort()
 
         Catch
@@ -94,8 +96,10 @@ Partial Class ProUpdate
         Dim strViewState As String = Nothing
 
         Dim CheckLog As String
+        Dim sPwd As String = Session("ProUpdPwd") & ""
+        Dim sNwPwd As String = Session("ProUpdNPwd") & ""
 
-        CheckLog = Checklogin(hdnUsrId.Value, hdnPwd.Value, hdnDesig.Value, hdnNwPwd.Value, hdnEmail.Value)
+        CheckLog = Checklogin(hdnUsrId.Value, sPwd, hdnDesig.Value, sNwPwd, hdnEmail.Value)
         If CheckLog <> "OK" Then
             spnInfo.InnerText = CheckLog
            
@@ -117,7 +121,7 @@ Partial Class ProUpdate
 
         sPostString = String.Empty
         sPostString += ("j_username=" + HttpUtility.UrlEncode(hdnUsrId.Value.Trim()))
-        sPostString += ("&j_password=" + HttpUtility.UrlEncode(hdnPwd.Value.Trim()))
+        sPostString += ("&j_password=" + HttpUtility.UrlEncode(sPwd.Trim()))
         sPostString += "&clickLogin=Go"
         sRefUrl = sUrl
         sUrl = "https://www.tdscpc.gov.in/app/j_security_check"
@@ -157,8 +161,8 @@ Partial Class ProUpdate
         sPostString += ("&PAN=" + HttpUtility.UrlEncode(hdnPan.Value.Trim()))
         sPostString += ("&dtofbirth=" + HttpUtility.UrlEncode(hdnDOB.Value.Trim()))
         sPostString += ("&designation=" + HttpUtility.UrlEncode(hdnDesig.Value.Trim()))
-        sPostString += ("&new_password=" + HttpUtility.UrlEncode(hdnNwPwd.Value.Trim()))
-        sPostString += ("&confirm_password=" + HttpUtility.UrlEncode(hdnNwPwd.Value.Trim()))
+        sPostString += ("&new_password=" + HttpUtility.UrlEncode(sNwPwd.Trim()))
+        sPostString += ("&confirm_password=" + HttpUtility.UrlEncode(sNwPwd.Trim()))
         sPostString += "&countryCode=%2B91"
         sPostString += ("&mobNo=" + HttpUtility.UrlEncode(hdnMob.Value.Trim()))
         sPostString += ("&emailId=" + HttpUtility.UrlEncode(hdnEmail.Value.Trim()))
@@ -198,7 +202,10 @@ Partial Class ProUpdate
                     ShowOutput(sResult)
                 End If
 
-
+            Else
+                ' The portal sent its profile form back: the details were refused, as its page says.
+                spnInfo.InnerText = ""
+                ShowOutput(sResult)
             End If
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")

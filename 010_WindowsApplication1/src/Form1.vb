@@ -110,6 +110,7 @@ Public Class Form1
         ' Makes the first DocumentCompleted fill the login form.
         FirstRun = True
         Dim IE As New SHDocVw.InternetExplorer()
+        IE.Quit()
 
         Dim str As String = "https://www.tdscpc.gov.in/app/login.xhtml"
         WB1.Navigate(str)
@@ -170,6 +171,7 @@ Public Class Form1
         WB1.Visible = False
 
         Dim IE As New SHDocVw.InternetExplorer()
+        IE.Quit()
 
         ' Only on the portal's root page: 20 Tab presses then Enter, counted from the current
         ' focus. Keystrokes go to whichever window is active, so the form must stay in front.

@@ -46,6 +46,7 @@ Public Class Form1
         Dim o2 As SHDocVw.IWebBrowserApp
 
         o2 = objIE
+        objIE.Quit()
 
         Dim sNavUrl As String = "https://onlineservices.tin.nsdl.com/etaxnew/tdsnontds.jsp"
         WB1.Navigate(sNavUrl)

@@ -18,25 +18,25 @@ Public Class clsIniFile
                                                                             ByVal lpKeyName As String, _
                                                                             ByVal lpDefault As String, _
                                                                             ByVal lpReturnedString As String, _
-                                                                            ByVal nSize As Long, _
-                                                                            ByVal lpFileName As String) As Long
+                                                                            ByVal nSize As Integer, _
+                                                                            ByVal lpFileName As String) As Integer
 
     ' Retrieves the values for all keys in given section from given INI file
     Private Declare Function GetPrivateProfileSection Lib "kernel32" Alias "GetPrivateProfileSectionA" (ByVal lpAppName As String, _
                                                                             ByVal lpReturnedString As String, _
-                                                                            ByVal nSize As Long, _
-                                                                            ByVal lpFileName As String) As Long
+                                                                            ByVal nSize As Integer, _
+                                                                            ByVal lpFileName As String) As Integer
 
     ' Writes the given key / value pair into the given section in the given INI file
     Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, _
                                                                             ByVal lpKeyName As String, _
                                                                             ByVal lpString As String, _
-                                                                            ByVal lpFileName As String) As Long
+                                                                            ByVal lpFileName As String) As Integer
 
     ' Writes the given section in the given INI file
     Private Declare Function WritePrivateProfileSection Lib "kernel32" Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, _
                                                                             ByVal lpString As String, _
-                                                                            ByVal lpFileName As String) As Long
+                                                                            ByVal lpFileName As String) As Integer
 
 #End Region
 
@@ -88,27 +88,28 @@ Public Class clsIniFile
             End If
             ' Any I/O error falls into the Catch below, and the method then returns "" unless the
             ' key was already found.
-            fs = New System.IO.FileStream(strFullPath, IO.FileMode.Open)
+            fs = New System.IO.FileStream(strFullPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             sr = New System.IO.StreamReader(fs)
             ' Read till end of file
             Do While (sr.Peek() > -1)
                 strLine = sr.ReadLine
-                ' Look for the required section
-                If InStr(1, strLine, strSection, CompareMethod.Text) Then
+                ' Look for the required section's header line, "[strSection]" in any case
+                If StrComp(Trim(strLine), "[" & strSection & "]", CompareMethod.Text) = 0 Then
                     ' Section found
                     ' Read keys till end of Section
                     Do
                         strLine = sr.ReadLine
-                        ' Look for required key
-                        If InStr(1, strLine, strKey, CompareMethod.Text) Then
+                        ' Look for required key: the name before the line's first "=", in any case
+                        If InStr(strLine, "=") <> 0 AndAlso StrComp(Trim(Left(strLine, InStr(strLine, "=") - 1)), strKey, CompareMethod.Text) = 0 Then
                             ' Required key found
                             ' Split the string and get value
                             parts = Split(strLine, "=")
                             bFlag = True
                             Exit Do
 
-                            ' We might have reached end of section without finding the required key
-                        ElseIf strLine = Nothing Then
+                            ' We might have reached end of section (a blank line or the next
+                            ' section's header) without finding the required key
+                        ElseIf strLine = Nothing OrElse Left(LTrim(strLine), 1) = "[" Then
                             Exit Do
                         End If
 

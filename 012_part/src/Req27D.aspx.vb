@@ -166,6 +166,7 @@ Partial Class Req27D
             "application/x-www-form-urlencoded", sPostString)
 
             sResult = New StreamReader(objresp.GetResponseStream()).ReadToEnd()
+            objresp.Close()
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br />" & _
                            "<input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -205,6 +206,7 @@ Partial Class Req27D
                     "application/x-www-form-urlencoded", sPostString)
 
                 sResult = New StreamReader(objresp.GetResponseStream()).ReadToEnd()
+                objresp.Close()
             Catch
                 ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br />" & _
                                "<input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -242,6 +244,7 @@ Partial Class Req27D
                         "application/x-www-form-urlencoded", sPostString)
 
                     sResult = New StreamReader(objresp.GetResponseStream()).ReadToEnd()
+                    objresp.Close()
                 Catch
                     ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br />" & _
                                    "<input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -334,6 +337,7 @@ Partial Class Req27D
                 "text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, _
                 "application/x-www-form-urlencoded", sPostString)
                 sResult = New StreamReader(objresp.GetResponseStream()).ReadToEnd()
+                objresp.Close()
 
                 ' When the confirmation heading is found, only the myProfile section is displayed.
                 ' Any other reply is displayed whole so the portal's own message is visible.

@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.Net;
+using System.Web;
 using System.Text.RegularExpressions;
 using SolviNo;
 
@@ -106,11 +107,11 @@ namespace MDATDS
         /// <summary>Logs in to TRACES in the session of ccCookie: "OK", or "Error:" and the portal's message.</summary>
         public string TracesLogin(string sUserId, string sPassword, string sTan, string sCaptcha, CookieContainer ccCookie)
         {
-            string sPostString = "username=" + sUserId
-                + "&j_username=" + sUserId + "%5E" + sTan
-                + "&j_password=" + sPassword.Replace("&", "%26").Replace("#", "%23")
-                + "&j_tanPan=" + sTan
-                + "&j_captcha=" + sCaptcha
+            string sPostString = "username=" + HttpUtility.UrlEncode(sUserId)
+                + "&j_username=" + HttpUtility.UrlEncode(sUserId + "^" + sTan)
+                + "&j_password=" + HttpUtility.UrlEncode(sPassword)
+                + "&j_tanPan=" + HttpUtility.UrlEncode(sTan)
+                + "&j_captcha=" + HttpUtility.UrlEncode(sCaptcha)
                 + "&clickLogin=Go";
             string sPageHtml = GetWebResponseString("https://www.tdscpc.gov.in/app/j_security_check", LoginPage, "POST", Accept, ccCookie, "application/x-www-form-urlencoded", sPostString);
             if (sPageHtml.Contains("loginForm"))

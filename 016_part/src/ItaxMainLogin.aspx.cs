@@ -329,7 +329,7 @@ public partial class ItaxMainLogin : System.Web.UI.Page
 
 
         System.Net.ServicePointManager.Expect100Continue = false;
-        System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 | SecurityProtocolType.Tls;
+        System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12;
         if (RemoteCertValCallBack == null)
         {
             RemoteCertValCallBack = ValidateServerCertificate;
@@ -397,7 +397,7 @@ public partial class ItaxMainLogin : System.Web.UI.Page
 
             spnInfo.InnerText = "";
 
-            lblS_MSG.Text = hdnMsg1.Value;
+            lblS_MSG.Text = HttpUtility.HtmlEncode(hdnMsg1.Value);
             Panel1.Visible = true;
 
             Session["referURL"] = strReferer.Trim();

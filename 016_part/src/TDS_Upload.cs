@@ -115,7 +115,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
                     Response.Redirect("Error.htm");
                     return;
                 }
-                if ((Session["Code"] == null) || (Session["EfileOtherDetails"] == null) || (Session["Cc"] == null && Session["FP"] == null && Session["referURL"] == null && Session["DOB"] == null))
+                if ((Session["Code"] == null) || (Session["EfileOtherDetails"] == null) || (Session["Cc"] == null || Session["FP"] == null || Session["referURL"] == null || Session["DOB"] == null))
                 {
                     ShowOutput("<center><b><span class=\"clsRed\">Session Expired! Please login again.... </span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                     spnInfo.InnerText = "";
@@ -316,6 +316,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
              
                 myResponse = ObjM.GetWebResponseTDSFileUpload(uploadUrl, reqUrl, "POST", "text/html,application/xhtml+xml,application/xml;q=0.9,*/*;q=0.8", ccCookie, otherDetails, fullPathFileName, outputfile, transId, stmt);
                 myContents = new System.IO.StreamReader(myResponse.GetResponseStream()).ReadToEnd();
+                myResponse.Close();
 
                 // If the portal sends back the upload form again, the return was rejected. The
                 // text of its "error" div is shown to the user.

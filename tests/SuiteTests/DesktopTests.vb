@@ -12,17 +12,25 @@ Public Class DesktopTests
         Return Path.Combine(PartOutput(part), "WindowsApplication1.exe")
     End Function
 
-    <Test>
-    Public Sub PanCheckShowsTheServiceAnswerForTheIniPan()
-        Dim exe As String = Prepare("003_WindowsApplication1", "itaxsite.ini", "[CHALLAN]" & vbLf & "PAN=AAAPA-1234A" & vbLf)
-        Using p As Process = StartProgram(exe, "")
+    ''' <summary>The PAN is the CHALLAN section's PAN key, whatever other lines name; the tool may be started from any folder.</summary>
+    <TestCase("[CHALLAN]|PAN=AAAPA-1234A", False, "Name : ASHOK KUMAR AGARWAL")>
+    <TestCase("[CHALLAN]|PAN=AAAPA-1234A", True, "Name : ASHOK KUMAR AGARWAL")>
+    <TestCase("[CHALLAN]|; PAN of the deductor below|PAN=AAAPA-1234A", False, "Name : ASHOK KUMAR AGARWAL")>
+    <TestCase("[CHALLAN]|DPAN=ZZZPZ9999Z|PAN=AAAPA-1234A", False, "Name : ASHOK KUMAR AGARWAL")>
+    <TestCase("[SETTINGS]|FORM=CHALLAN 280|PAN=ZZZPZ9999Z||[CHALLAN]|PAN=AAAPA-1234A", False, "Name : ASHOK KUMAR AGARWAL")>
+    <TestCase("[CHALLAN]|CIN=1|[BANK]|PAN=AAAPA-1234A", False, "PAN structure is not valid")>
+    Public Sub PanCheckShowsTheServiceAnswerForTheIniPan(ByVal ini As String, ByVal elsewhere As Boolean, ByVal expected As String)
+        Dim exe As String = Prepare("003_WindowsApplication1", "itaxsite.ini", ini.Replace("|", vbLf) & vbLf)
+        File.Delete(Path.Combine(PartOutput("003_WindowsApplication1"), "a.txt"))
+        Using p As Process = StartProgram(exe, "", workingDirectory:=If(elsewhere, Path.GetTempPath(), Nothing))
             Try
                 Assert.IsTrue(WaitForWindow("JALRIVIA PAN Verification", 30000))
                 Dim answer As String = File.ReadAllText(Path.Combine(PartOutput("003_WindowsApplication1"), "a.txt"))
-                StringAssert.Contains("Name : ASHOK KUMAR AGARWAL", answer)
+                StringAssert.Contains(expected, answer)
                 Assert.IsFalse(File.Exists(Path.Combine(PartOutput("003_WindowsApplication1"), "CheckPan.bat")))
             Finally
                 p.Kill()
+                p.WaitForExit()
             End Try
         End Using
     End Sub
@@ -50,7 +58,8 @@ Public Class DesktopTests
                 p.Kill()
             End Try
         End Using
-        Prepare("010_WindowsApplication1", "TDSSite.ini", "[JALRIVIA]" & vbLf & "TAN=DELA12345B" & vbLf)
+        ' A Work key of the next section is not this one's.
+        Prepare("010_WindowsApplication1", "TDSSite.ini", "[JALRIVIA]" & vbLf & "TAN=DELA12345B" & vbLf & "[CHALLAN]" & vbLf & "Work=Login" & vbLf)
         RunProgram(exe, "", "", 30000)
     End Sub
 End Class

@@ -12,12 +12,12 @@ Public Module Programs
         Return Path.Combine(Root(), part, "src", "bin", "Debug")
     End Function
 
-    ''' <summary>Starts a program with the stand-ins of stubs/bin on PATH.</summary>
-    Public Function StartProgram(ByVal exe As String, ByVal arguments As String, Optional ByVal openedPage As String = "") As Process
+    ''' <summary>Starts a program with the stand-ins of stubs/bin on PATH, in its own folder unless another is given.</summary>
+    Public Function StartProgram(ByVal exe As String, ByVal arguments As String, Optional ByVal openedPage As String = "", Optional ByVal workingDirectory As String = Nothing) As Process
         Dim stubs As String = Path.Combine(Root(), "stubs", "bin")
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & arguments)
         info.UseShellExecute = False
-        info.WorkingDirectory = Path.GetDirectoryName(exe)
+        info.WorkingDirectory = If(workingDirectory, Path.GetDirectoryName(exe))
         info.EnvironmentVariables("PATH") = stubs & ":" & Environment.GetEnvironmentVariable("PATH")
         info.EnvironmentVariables("LD_PRELOAD") = Path.Combine(stubs, "shellexec.so")
         info.EnvironmentVariables("MONO_IOMAP") = "all"
