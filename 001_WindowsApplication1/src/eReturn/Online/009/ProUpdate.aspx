@@ -6,11 +6,9 @@
 <body>
 <form id="form1" runat="server">
 <asp:HiddenField ID="hdnUsrId" runat="server" />
-<asp:HiddenField ID="hdnPwd" runat="server" />
 <asp:HiddenField ID="hdnPan" runat="server" />
 <asp:HiddenField ID="hdnDOB" runat="server" />
 <asp:HiddenField ID="hdnDesig" runat="server" />
-<asp:HiddenField ID="hdnNwPwd" runat="server" />
 <asp:HiddenField ID="hdnMob" runat="server" />
 <asp:HiddenField ID="hdnEmail" runat="server" />
 <span id="spnInfo" runat="server"></span>
