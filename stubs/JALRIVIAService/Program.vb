@@ -1,8 +1,8 @@
-' Stand-in for the maker's SOAP service (lanlefen.in JALRIVIAService): answers the calls of 007's
+' Stand-in for the maker's SOAP service (lanlefen.in JALRIVIAService): answers the calls of ServiceClient's
 ' proxy over HTTP on this machine, from accounts.csv (PAN, password, DOB, name, CA),
 ' challans.csv (TAN, date ddMMyyyy, BSR, serial, amount) and receipts.csv (TAN, receipt number, form,
 ' financial year, quarter, date filed). Files are zipped or PDF-protected
-' with the passwords 007 opens them with.
+' with the passwords ServiceClient opens them with.
 Imports System.IO
 Imports System.Net
 Imports System.Text

@@ -7,9 +7,9 @@ Public Module Programs
         Return Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
     End Function
 
-    ''' <summary>Folder of a built part's output.</summary>
-    Public Function PartOutput(ByVal part As String) As String
-        Return Path.Combine(Root(), part, "src", "bin", "Debug")
+    ''' <summary>Folder of a built desktop program's output.</summary>
+    Public Function ProgramOutput(ByVal program As String) As String
+        Return Path.Combine(Root(), "WindowsApplication1", program, "bin", "Debug")
     End Function
 
     ''' <summary>Starts a program with the stand-ins of stubs/bin on PATH, in its own folder unless another is given.</summary>

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports NUnit.Framework
 
-''' <summary>007 run in each mode against the service stand-in; message boxes are answered with Enter.</summary>
+''' <summary>The service client run in each mode against the service stand-in; message boxes are answered with Enter.</summary>
 <TestFixture>
 Public Class ServiceClientTests
     Private service As Process
@@ -21,9 +21,9 @@ Public Class ServiceClientTests
         service.Kill()
     End Sub
 
-    ''' <summary>Runs 007 with (credentials, file, mode), pressing Enter until it ends; returns the file's text.</summary>
+    ''' <summary>Runs the client with (credentials, file, mode), pressing Enter until it ends; returns the file's text.</summary>
     Private Function RunMode(ByVal credentials As String, ByVal file As String, ByVal mode As String) As String
-        Dim exe As String = Path.Combine(PartOutput("007_WindowsApplication1"), "WindowsApplication1.exe")
+        Dim exe As String = Path.Combine(ProgramOutput("ServiceClient"), "WindowsApplication1.exe")
         Using p As Process = StartProgram(exe, """" & credentials & """ """ & file & """ " & mode, file & ".opened")
             Dim sw As Stopwatch = Stopwatch.StartNew()
             Do Until p.WaitForExit(1500)
@@ -68,7 +68,7 @@ Public Class ServiceClientTests
 
     <Test>
     Public Sub WrongLoginInAFileModeShowsPasswordWrong()
-        Dim exe As String = Path.Combine(PartOutput("007_WindowsApplication1"), "WindowsApplication1.exe")
+        Dim exe As String = Path.Combine(ProgramOutput("ServiceClient"), "WindowsApplication1.exe")
         Using p As Process = StartProgram(exe, """" & Ashok.Replace("1980", "1981") & """ """ & Path.Combine(work, "wrong.zip") & """ IT_26AS")
             Try
                 Assert.IsTrue(WaitForWindow("WindowsApplication1", 30000))

@@ -1,0 +1,14 @@
+<%@ Page Language="C#" AutoEventWireup="true" Inherits="DownAll, Pages.Traces" %>
+<html>
+<head id="Head1" runat="server"><title>TRACES Downloads</title>
+<script type="text/javascript">function Init(t) { document.getElementById('btnLoad').click(); }</script>
+</head>
+<body>
+<form id="form1" runat="server">
+<asp:HiddenField ID="HDNReqId" runat="server" />
+<span id="spnInfo" runat="server"></span>
+<div id="dvResult" runat="server"></div>
+<asp:Button ID="btnLoad" runat="server" Text="Load" OnClick="btnLoad_Click" /><br />
+</form>
+</body>
+</html>

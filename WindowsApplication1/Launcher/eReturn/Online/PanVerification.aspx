@@ -1,0 +1,13 @@
+<%@ Page Language="C#" AutoEventWireup="true" Inherits="PanVerification, Pages.Login" %>
+<html>
+<head id="Head1" runat="server"><title>PAN Verification</title>
+<script type="text/javascript">function Init(t) { document.getElementById('btnLoad').click(); }</script>
+</head>
+<body>
+<form id="form1" runat="server">
+<span id="spnInfo" runat="server"></span>
+<div id="dvResult" runat="server"></div>
+<asp:Button ID="btnLoad" runat="server" Text="Load" OnClick="btnLoad_Click" /><br />
+</form>
+</body>
+</html>
