@@ -5,7 +5,7 @@ Public Class Form1
     Private eventHandled As Boolean
     Dim WithEvents myProcess As New Process()
 
-    Dim s As Server
+    Dim webServer As Server
     ''' <summary>
     ''' Argument 0 is the page path under the site root and argument 1 is the window title prefix to
     ''' watch. The IIS value must be exactly "1", with no spaces around "=", to pick IIS Express.
@@ -25,13 +25,13 @@ Public Class Form1
         On Error Resume Next
         Dim webPath As String
 
-        s.Stop()
+        webServer.Stop()
         ' Serves eReturn\Online at virtual path /JALRIVIA on port 8083. RootUrl carries both, so
         ' the page path is appended to it.
-        s = New Server(8083, "/JALRIVIA", Application.StartupPath & "\eReturn\Online")
-        s.Start()
+        webServer = New Server(8083, "/JALRIVIA", Application.StartupPath & "\eReturn\Online")
+        webServer.Start()
 
-        Dim rootUrl As String = s.RootUrl
+        Dim rootUrl As String = webServer.RootUrl
 
         ' Decodes placeholders from the command line. For example "a.aspxHAXHx#y=1" becomes
         ' "a.aspx%23x&y=1". "Percentage" becomes "%2525", which yields "%" only after two rounds
@@ -63,28 +63,28 @@ Public Class Form1
     Public Sub Tapas_EVATIIS(ByVal TempText As String)
         On Error Resume Next
         Dim FileStream As System.IO.FileStream
-        Dim ArchVers As String
-        Dim Archy As String
-        Dim Set_Pathh As String = "@Echo off"
-        Dim PathVar As String = ""
-        Dim IE_Bat As String = ""
+        Dim addressWidth As String
+        Dim programFiles As String
+        Dim echoOffLine As String = "@Echo off"
+        Dim setPathLine As String = ""
+        Dim iisExpressLine As String = ""
         Dim objWMIService, objItem, colItems
         objWMIService = GetObject("Winmgmts:")
         colItems = objWMIService.ExecQuery("SELECT * FROM Win32_Processor")
         ' On a machine with several processors, the last one's AddressWidth decides.
         For Each objItem In colItems
-            ArchVers = objItem.AddressWidth
+            addressWidth = objItem.AddressWidth
         Next
-        Archy = ""
+        programFiles = ""
         ' A 32-bit system has IIS Express under Program Files, and a 64-bit one has it under
         ' Program Files (x86).
-        If ArchVers = "32" Then
-            Archy = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
+        If addressWidth = "32" Then
+            programFiles = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
         Else
-            Archy = Environment.ExpandEnvironmentVariables("%ProgramFiles(x86)%")
+            programFiles = Environment.ExpandEnvironmentVariables("%ProgramFiles(x86)%")
         End If
-        PathVar = "set path=%PATH%;" & Archy & "\IIS Express"
-        IE_Bat = "iisexpress /path:" & Application.StartupPath & "\eReturn\Online" & "  " & "/port:8084"
+        setPathLine = "set path=%PATH%;" & programFiles & "\IIS Express"
+        iisExpressLine = "iisexpress /path:" & Application.StartupPath & "\eReturn\Online" & "  " & "/port:8084"
         TempText = Replace(TempText, "HAXH", "%23")
         TempText = Replace(TempText, "ampercent", "%26")
         TempText = Replace(TempText, "Percentage", "%2525")
@@ -97,21 +97,21 @@ Public Class Form1
             fi.Delete()
         End If
         FileStream = New System.IO.FileStream(Application.StartupPath & "\ereturn\Temp.bat", IO.FileMode.CreateNew)
-        Dim objReader As System.IO.StreamWriter
-        objReader = New System.IO.StreamWriter(FileStream)
+        Dim objWriter As System.IO.StreamWriter
+        objWriter = New System.IO.StreamWriter(FileStream)
         Dim batchline As String = ""
-        objReader.WriteLine(Set_Pathh)
-        objReader.WriteLine(PathVar)
-        objReader.WriteLine(IE_Bat)
+        objWriter.WriteLine(echoOffLine)
+        objWriter.WriteLine(setPathLine)
+        objWriter.WriteLine(iisExpressLine)
         ' Pause holds the console open after IIS Express exits, so its output stays visible.
-        objReader.WriteLine("Pause")
-        objReader.Close()
+        objWriter.WriteLine("Pause")
+        objWriter.Close()
         FileStream.Close()
         Dim myProcess2 As Process = System.Diagnostics.Process.Start(Application.StartupPath & "\ereturn\Temp.bat")
         ' The port must match the /port value in the batch file. The browser is started without
         ' waiting for IIS Express to listen.
-        Dim IE_Import_Open As String = "http://localhost:8084/" & TempText
-        Dim myProcess As Process = System.Diagnostics.Process.Start(IE_Import_Open)
+        Dim pageUrl As String = "http://localhost:8084/" & TempText
+        Dim myProcess As Process = System.Diagnostics.Process.Start(pageUrl)
         If My.Application.CommandLineArgs(1) = "JALRIVIA-TDS/TCS Downloads" Then
             wait(30000)
         Else
@@ -127,21 +127,21 @@ Public Class Form1
     Function IsProcessRunning(ByVal name As String) As Boolean
 
 
-        Dim ProName As Object = False
+        Dim windowFound As Object = False
 
         Do While True
-            ProName = False
+            windowFound = False
             Dim processes() As Process
             processes = System.Diagnostics.Process.GetProcesses()
-            Dim thread As Process
-            For Each thread In processes
-                If Mid(thread.MainWindowTitle, 1, Len(name)) = name Then
-                    ProName = True
+            Dim runningProcess As Process
+            For Each runningProcess In processes
+                If Mid(runningProcess.MainWindowTitle, 1, Len(name)) = name Then
+                    windowFound = True
                     Exit For
                 End If
             Next
 
-            If ProName = False Then
+            If windowFound = False Then
                 End
             End If
         Loop

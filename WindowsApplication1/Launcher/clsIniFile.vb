@@ -45,7 +45,7 @@ Public Class clsIniFile
         Dim objStream As System.IO.FileStream
         Dim objReader As System.IO.StreamReader
         Dim strValue As String = ""
-        Dim Lines() As String = {}
+        Dim Parts() As String = {}
         Dim strLine As String
 
         Try
@@ -66,7 +66,7 @@ Public Class clsIniFile
                     While True ' Read the entire section
                         strLine = objReader.ReadLine()
                         If InStr(strLine, "=") <> 0 AndAlso StrComp(Trim(Left(strLine, InStr(strLine, "=") - 1)), strKey, CompareMethod.Text) = 0 Then
-                            Lines = Split(strLine, "=")
+                            Parts = Split(strLine, "=")
                             Found = True
                             Exit Do
                         ElseIf strLine = Nothing OrElse Left(LTrim(strLine), 1) = "[" Then
@@ -84,7 +84,7 @@ Public Class clsIniFile
         If Found Then
             ' Returns the text between the first and second "=", untrimmed. For example "IIS=1"
             ' gives "1", and "IIS = 1" gives " 1".
-            Return Lines(1)
+            Return Parts(1)
         Else
             Return ""
         End If
@@ -102,15 +102,15 @@ Public Class clsIniFile
     ''' is cut off.
     ''' </summary>
     Public Function GetSection(ByVal strSection As String) As Object
-        Dim lngLong As Long
+        Dim lngLength As Long
         Dim strTmp As String
 
         ' Create string of nulls.
         strTmp = Space(4096)
         ' Save number of characters returned.
-        lngLong = GetPrivateProfileSection(strSection, strTmp, BufferSize, strIniFile)
+        lngLength = GetPrivateProfileSection(strSection, strTmp, BufferSize, strIniFile)
         ' Remove nulls, convert to array, store in return variable.
-        GetSection = Split(Left(strTmp, lngLong), Chr(0))
+        GetSection = Split(Left(strTmp, lngLength), Chr(0))
     End Function
 
     ''' <summary>
@@ -118,14 +118,14 @@ Public Class clsIniFile
     ''' value.
     ''' </summary>
     Public Function GetSectionKeys(ByVal strSection As String) As Object
-        Dim lngLong As Long
+        Dim lngLength As Long
         Dim strTmp As String
 
         ' Create string with enough nulls to store return data.
         strTmp = Space(4096)
         ' Save number of characters returned.
-        lngLong = GetPrivateProfileString(strSection, vbNullString, vbNullString, strTmp, BufferSize, strIniFile)
+        lngLength = GetPrivateProfileString(strSection, vbNullString, vbNullString, strTmp, BufferSize, strIniFile)
         ' Remove nulls, convert to array, store in return var.
-        GetSectionKeys = Split(Left(strTmp, lngLong), Chr(0))
+        GetSectionKeys = Split(Left(strTmp, lngLength), Chr(0))
     End Function
 End Class
