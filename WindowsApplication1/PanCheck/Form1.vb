@@ -5,7 +5,7 @@
 Public Class Form1
 
     Private FirstRun As Boolean = False
-    Private FirstRun1 As Boolean = False
+    Private SecondRun As Boolean = False
     Private GLDrive As String = "C:\"
     Private FR As Boolean = False
 
@@ -62,13 +62,13 @@ Public Class Form1
             ' Flags are switched before acting so the page loaded by the click is handled by the
             ' fill branch, and every page after by the summary branch.
             FirstRun = False
-            FirstRun1 = True
+            SecondRun = True
             Dim WD As HtmlDocument = WB1.Document
             Dim MyHtmlElement As HtmlElement = WD.GetElementById("280")
             MyHtmlElement.RaiseEvent("OnClick")
 
-        ElseIf FirstRun1 Then
-            FirstRun1 = False
+        ElseIf SecondRun Then
+            SecondRun = False
             Dim WD As HtmlDocument = WB1.Document
             GetGlDrive()
             ' GetValue reopens and rescans the file on every call, once per field for each input
@@ -122,34 +122,34 @@ Public Class Form1
 
             Next myHTmlElement
 
-            Dim MyHTmlElementCollection1 As HtmlElementCollection = _
+            Dim selectElements As HtmlElementCollection = _
                             WB1.Document.GetElementsByTagName("select")
             ' Search for an element of type 'SELECT'.
-            For Each myHTmlElement1 As HtmlElement In MyHTmlElementCollection1
-                If myHTmlElement1.GetAttribute("name").Equals("AssessYear") Then
+            For Each selectElement As HtmlElement In selectElements
+                If selectElement.GetAttribute("name").Equals("AssessYear") Then
                     ' YEAR, STATE and BankNA hold zero-based option indexes, not option text: "0"
                     ' selects the first entry.
-                    myHTmlElement1.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "YEAR"))
+                    selectElement.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "YEAR"))
                 End If
-                If myHTmlElement1.GetAttribute("name").Equals("Add_State") Then
-                    myHTmlElement1.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "STATE"))
+                If selectElement.GetAttribute("name").Equals("Add_State") Then
+                    selectElement.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "STATE"))
                 End If
-                If myHTmlElement1.GetAttribute("name").Equals("BankName_c") Then
-                    myHTmlElement1.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "BankNA"))
+                If selectElement.GetAttribute("name").Equals("BankName_c") Then
+                    selectElement.SetAttribute("selectedindex", ini.GetValue("CHALLAN", "BankNA"))
                 End If
-            Next myHTmlElement1
+            Next selectElement
 
         Else
             Dim WD As HtmlDocument = WB1.Document
             ' Hidden on the result page, so only the message boxes show the outcome.
             WB1.Visible = False
-            Dim MyHTmlElementCollection2 As HtmlElementCollection = _
+            Dim rows As HtmlElementCollection = _
                                WB1.Document.GetElementsByTagName("TR")
-            For Each myHTmlElement2 As HtmlElement In MyHTmlElementCollection2
+            For Each row As HtmlElement In rows
                 ' Every row whose text contains "Full" in any case gets its own message box; Mid
                 ' from 10 drops the first nine characters.
-                If InStr(myHTmlElement2.InnerText, "Full", CompareMethod.Text) > 0 Then
-                    MsgBox(Mid(myHTmlElement2.InnerText, 10))
+                If InStr(row.InnerText, "Full", CompareMethod.Text) > 0 Then
+                    MsgBox(Mid(row.InnerText, 10))
                 End If
             Next
 

@@ -6,17 +6,17 @@ Imports System.Text.RegularExpressions
 Public Class Form2
     Inherits System.Windows.Forms.Form
     Dim FirstRun As Boolean = False
-    Dim FirstRun1 As Boolean = False
+    Dim SecondRun As Boolean = False
     Dim GLDrive As String = "C:\"
     Dim FR As Boolean = False
     Private Sub GetGlDrive()
-        Dim FN As String = Application.StartupPath
-        If Microsoft.VisualBasic.Right(FN, 1) <> "\" Then FN += "\"
-        FN += "Drive.txt"
-        Dim FIP As New IO.FileInfo(FN)
-        If FIP.Exists = True Then
-            Dim FSZ As New System.IO.FileStream(FN, System.IO.FileMode.Open)
-            Dim SR As New System.IO.StreamReader(FSZ)
+        Dim strDriveFile As String = Application.StartupPath
+        If Microsoft.VisualBasic.Right(strDriveFile, 1) <> "\" Then strDriveFile += "\"
+        strDriveFile += "Drive.txt"
+        Dim fiDrive As New IO.FileInfo(strDriveFile)
+        If fiDrive.Exists = True Then
+            Dim fsDrive As New System.IO.FileStream(strDriveFile, System.IO.FileMode.Open)
+            Dim SR As New System.IO.StreamReader(fsDrive)
             ' Only the last line of Drive.txt is kept.
             Do While SR.Peek > -1
                 GLDrive = SR.ReadLine
@@ -33,7 +33,7 @@ Public Class Form2
         GetGlDrive()
 
         Dim objIniFile As New clsIniFile
-        Dim strIniFile As String
+        Dim strBatFile As String
         Dim Pack As String
         Dim CIN As String
 
@@ -43,56 +43,56 @@ Public Class Form2
         CIN = objIniFile.GetValue("CHALLAN", "CIN")
         objIniFile = Nothing
 
-        strIniFile = Application.StartupPath & "\CheckPan.bat"
-        Dim fi As New IO.FileInfo(strIniFile)
+        strBatFile = Application.StartupPath & "\CheckPan.bat"
+        Dim fi As New IO.FileInfo(strBatFile)
         ' The batch file must be deleted first because FileMode.CreateNew throws if it exists.
         If fi.Exists = True Then     ' False means file not found
-            Kill(strIniFile)
+            Kill(strBatFile)
         End If
-10:     Dim fsz As New System.IO.FileStream(strIniFile, System.IO.FileMode.CreateNew)
+10:     Dim fsBat As New System.IO.FileStream(strBatFile, System.IO.FileMode.CreateNew)
         Dim strOPFile As String
         strOPFile = Application.StartupPath & "\a.txt"
-        Dim fi1 As New IO.FileInfo(strOPFile)
+        Dim fiResult As New IO.FileInfo(strOPFile)
         ' A leftover a.txt is deleted so a previous result is never shown as this one.
-        If fi1.Exists = True Then Kill(strOPFile)
+        If fiResult.Exists = True Then Kill(strOPFile)
 
-        Dim s As New IO.StreamWriter(fsz)
-        Dim S1 As String = ""
+        Dim swBat As New IO.StreamWriter(fsBat)
+        Dim strText As String = ""
 
-        S1 = "Java -cp GetPanInfo-Client.jar com.in.service.pan.PanWSClient " & Regex.Replace(Label2.Text, "[^A-Za-z0-9]", "") & " " & Val(Format(Now, "yyyyddHHMM") & "") * 36.799 & ">a.txt"
-        s.WriteLine("@echo off")
-        s.WriteLine(S1)
-        s.Close()
-        fsz.Close()
+        strText = "Java -cp GetPanInfo-Client.jar com.in.service.pan.PanWSClient " & Regex.Replace(Label2.Text, "[^A-Za-z0-9]", "") & " " & Val(Format(Now, "yyyyddHHMM") & "") * 36.799 & ">a.txt"
+        swBat.WriteLine("@echo off")
+        swBat.WriteLine(strText)
+        swBat.Close()
+        fsBat.Close()
         ' The batch runs in the program's folder, where a.txt is looked for below.
-        Process.Start(New ProcessStartInfo(strIniFile) With {.WorkingDirectory = Application.StartupPath})
+        Process.Start(New ProcessStartInfo(strBatFile) With {.WorkingDirectory = Application.StartupPath})
         Me.Cursor = Cursors.WaitCursor
         ' Shown before the wait, so the form paints and its Close button answers while it lasts.
         Me.Show()
         'get the status from the txt file
 
         On Error GoTo 30
-20:     If fi1.Exists = True Then
+20:     If fiResult.Exists = True Then
             ' The result is read from a copy. If a.txt is still held by the Java client, the copy
             ' or open fails, and On Error jumps to 30 to retry.
             FileCopy(Application.StartupPath & "\" & "a.txt", Application.StartupPath & "\" & "b.txt")
-            Dim FZ As New System.IO.FileStream(Replace(strOPFile, "a.txt", "b.txt"), IO.FileMode.Open)
-            Dim s2 As New IO.StreamReader(FZ)
-            S1 = s2.ReadToEnd()
+            Dim fsResult As New System.IO.FileStream(Replace(strOPFile, "a.txt", "b.txt"), IO.FileMode.Open)
+            Dim srResult As New IO.StreamReader(fsResult)
+            strText = srResult.ReadToEnd()
             ' An empty file means the client has not written yet, so b.txt is removed and the
             ' check repeats.
-            If S1 <> "" Then
-                Kill(strIniFile)
-                MsgBox(Replace(S1, "Error if any:null", ""), MsgBoxStyle.Information, "JALRIVIA PAN Verification")
+            If strText <> "" Then
+                Kill(strBatFile)
+                MsgBox(Replace(strText, "Error if any:null", ""), MsgBoxStyle.Information, "JALRIVIA PAN Verification")
                 End
             Else
-                FZ.Close()
+                fsResult.Close()
                 Kill(Application.StartupPath & "\b.txt")
                 GoTo 30
             End If
             Exit Sub
         End If
-30:     fi1 = Nothing
+30:     fiResult = Nothing
         ' Ends the handling of an error, so a later one jumps to 30 again; then the form's messages
         ' are handled and the check pauses before it repeats.
         On Error GoTo -1
@@ -100,7 +100,7 @@ Public Class Form2
         Threading.Thread.Sleep(100)
         ' A fresh FileInfo is needed because FileInfo caches Exists, so the old instance would
         ' never see a.txt appear.
-        fi1 = New IO.FileInfo(strOPFile)
+        fiResult = New IO.FileInfo(strOPFile)
         GoTo 20
     End Sub
 
