@@ -20,8 +20,8 @@ Partial Class Form1
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Lbl = New System.Windows.Forms.Label()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.ButClose = New System.Windows.Forms.Button()
+        Me.ButConnect = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'Lbl
@@ -34,25 +34,25 @@ Partial Class Form1
         Me.Lbl.TabIndex = 0
         Me.Lbl.Text = "Label1"
         '
-        'Button1
+        'ButClose
         '
-        Me.Button1.Location = New System.Drawing.Point(644, 182)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(77, 27)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "Close"
-        Me.Button1.UseVisualStyleBackColor = True
-        Me.Button1.Visible = False
+        Me.ButClose.Location = New System.Drawing.Point(644, 182)
+        Me.ButClose.Name = "ButClose"
+        Me.ButClose.Size = New System.Drawing.Size(77, 27)
+        Me.ButClose.TabIndex = 1
+        Me.ButClose.Text = "Close"
+        Me.ButClose.UseVisualStyleBackColor = True
+        Me.ButClose.Visible = False
         '
-        'Button2
+        'ButConnect
         '
-        Me.Button2.Location = New System.Drawing.Point(561, 182)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(77, 27)
-        Me.Button2.TabIndex = 2
-        Me.Button2.Text = "Connect"
-        Me.Button2.UseVisualStyleBackColor = True
-        Me.Button2.Visible = False
+        Me.ButConnect.Location = New System.Drawing.Point(561, 182)
+        Me.ButConnect.Name = "ButConnect"
+        Me.ButConnect.Size = New System.Drawing.Size(77, 27)
+        Me.ButConnect.TabIndex = 2
+        Me.ButConnect.Text = "Connect"
+        Me.ButConnect.UseVisualStyleBackColor = True
+        Me.ButConnect.Visible = False
         '
         'Form1
         '
@@ -60,8 +60,8 @@ Partial Class Form1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(733, 221)
         Me.ControlBox = False
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ButConnect)
+        Me.Controls.Add(Me.ButClose)
         Me.Controls.Add(Me.Lbl)
         Me.Name = "Form1"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
@@ -70,7 +70,7 @@ Partial Class Form1
 
     End Sub
     Friend WithEvents Lbl As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ButClose As System.Windows.Forms.Button
+    Friend WithEvents ButConnect As System.Windows.Forms.Button
 
 End Class
