@@ -2,9 +2,9 @@ Imports System.IO
 
 Public Class Form1
 
-    Private SRun As Boolean = False
+    Private KycFormFilled As Boolean = False
     Private FirstRun As Boolean = False
-    Private FirstRun1 As Boolean = False
+    Private SecondRun As Boolean = False
     Private LoginS As Boolean = False
     Private TempCount As Double = 0
 
@@ -76,26 +76,26 @@ Public Class Form1
 
         GetGlDrive()
 
-        Dim INITTest As New clsIniFile : INITTest.INIFileName = GLDrive + "TDSSite.ini"
+        Dim INI As New clsIniFile : INI.INIFileName = GLDrive + "TDSSite.ini"
 
-        TempTAN = INITTest.GetValue("JALRIVIA", "TAN")
-        TempUID = INITTest.GetValue("JALRIVIA", "LoginID")
-        TempUPwd = INITTest.GetValue("JALRIVIA", "LoginPWD")
-        TempWork = INITTest.GetValue("JALRIVIA", "Work")
+        TempTAN = INI.GetValue("JALRIVIA", "TAN")
+        TempUID = INI.GetValue("JALRIVIA", "LoginID")
+        TempUPwd = INI.GetValue("JALRIVIA", "LoginPWD")
+        TempWork = INI.GetValue("JALRIVIA", "Work")
 
-        TempAckNo = INITTest.GetValue("JALRIVIA", "AckNo")
-        TempChNo = INITTest.GetValue("JALRIVIA", "ChaNo")
-        TempChDT = INITTest.GetValue("JALRIVIA", "ChaDT")
-        TempBSR = INITTest.GetValue("JALRIVIA", "BSRNo")
-        TempChAmt = INITTest.GetValue("JALRIVIA", "ChaAmt")
+        TempAckNo = INI.GetValue("JALRIVIA", "AckNo")
+        TempChNo = INI.GetValue("JALRIVIA", "ChaNo")
+        TempChDT = INI.GetValue("JALRIVIA", "ChaDT")
+        TempBSR = INI.GetValue("JALRIVIA", "BSRNo")
+        TempChAmt = INI.GetValue("JALRIVIA", "ChaAmt")
 
-        TempPan1 = INITTest.GetValue("JALRIVIA", "Pan1")
-        TempPan2 = INITTest.GetValue("JALRIVIA", "Pan2")
-        TempPan3 = INITTest.GetValue("JALRIVIA", "Pan3")
+        TempPan1 = INI.GetValue("JALRIVIA", "Pan1")
+        TempPan2 = INI.GetValue("JALRIVIA", "Pan2")
+        TempPan3 = INI.GetValue("JALRIVIA", "Pan3")
 
-        TempAmt1 = INITTest.GetValue("JALRIVIA", "Amt1")
-        TempAmt2 = INITTest.GetValue("JALRIVIA", "Amt2")
-        TempAmt3 = INITTest.GetValue("JALRIVIA", "Amt3")
+        TempAmt1 = INI.GetValue("JALRIVIA", "Amt1")
+        TempAmt2 = INI.GetValue("JALRIVIA", "Amt2")
+        TempAmt3 = INI.GetValue("JALRIVIA", "Amt3")
 
         ' An empty or missing Work value ends the program before any page loads. Other unmatched
         ' values keep the title "Form1".
@@ -204,8 +204,8 @@ Public Class Form1
 
         TempCount = 2
 
-        Dim IEList As HtmlElementCollection = WB1.Document.GetElementsByTagName("select")
-        For Each curElement As HtmlElement In IEList
+        Dim SelectList As HtmlElementCollection = WB1.Document.GetElementsByTagName("select")
+        For Each curElement As HtmlElement In SelectList
             If curElement.GetAttribute("id").Equals("returnType") Then
                 curElement.SetAttribute("value", TempITR)
             End If
@@ -220,20 +220,20 @@ Public Class Form1
 
         If FirstRun = True Then
             FirstRun = False
-            FirstRun1 = True
+            SecondRun = True
             Dim x As HtmlDocument
             x = WB1.Document
-            Dim m As HtmlElement = WB1.Document.GetElementById("userId")
-            m.SetAttribute("value", TempUID)
+            Dim loginField As HtmlElement = WB1.Document.GetElementById("userId")
+            loginField.SetAttribute("value", TempUID)
             ' Only the user ID raises onchange. The password and TAN are set without it.
-            m.RaiseEvent("onchange")
-            m = WB1.Document.GetElementById("psw")
-            m.SetAttribute("value", TempUPwd)
-            m = WB1.Document.GetElementById("tanpan")
-            m.SetAttribute("value", TempTAN)
-            Dim IEList As HtmlElementCollection = WB1.Document.GetElementsByTagName("input")
+            loginField.RaiseEvent("onchange")
+            loginField = WB1.Document.GetElementById("psw")
+            loginField.SetAttribute("value", TempUPwd)
+            loginField = WB1.Document.GetElementById("tanpan")
+            loginField.SetAttribute("value", TempTAN)
+            Dim InputList As HtmlElementCollection = WB1.Document.GetElementsByTagName("input")
 
-            For Each curElement As HtmlElement In IEList
+            For Each curElement As HtmlElement In InputList
                 ' Enter is sent to every submit input, not just the first. Timer1 then waits for
                 ' the captcha.
                 If curElement.GetAttribute("type") = "submit" Then
@@ -248,15 +248,15 @@ Public Class Form1
             ' For "Login", each later load starts Timer3 for one error check.
             Timer3.Enabled = True
         Else
-            If SRun = False Then
+            If KycFormFilled = False Then
 
-                Dim ets As HtmlElementCollection = WB1.Document.GetElementsByTagName("input")
+                Dim KycInputList As HtmlElementCollection = WB1.Document.GetElementsByTagName("input")
 
                 If WB1.Document.Url.AbsoluteUri = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml" Then
                     ' Set before filling so the form is filled only once per run.
-                    SRun = True
+                    KycFormFilled = True
 
-                    For Each curElement As HtmlElement In ets
+                    For Each curElement As HtmlElement In KycInputList
 
                         If curElement.GetAttribute("id").Equals("token") Then
                             curElement.SetAttribute("value", TempAckNo)
@@ -298,8 +298,8 @@ Public Class Form1
                     Next
 
                     ' The inputs are fetched again before looking for the submit button.
-                    ets = WB1.Document.GetElementsByTagName("input")
-                    For Each curElement As HtmlElement In ets
+                    KycInputList = WB1.Document.GetElementsByTagName("input")
+                    For Each curElement As HtmlElement In KycInputList
                         If curElement.GetAttribute("ID").Equals("clickKYC") Then
                             curElement.Focus()
                             SendKeys.Send("{ENTER}")
@@ -317,7 +317,7 @@ Public Class Form1
                 End If
             End If
 
-            ' Runs on every later load of this form once SRun is set, and on the same load if no
+            ' Runs on every later load of this form once KycFormFilled is set, and on the same load if no
             ' "clickKYC" input was found. The 23 Tab presses then Enter depend on the page's focus
             ' order, so a layout change moves the Enter to another control.
             If WB1.Document.Url.AbsoluteUri = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml" Then
@@ -332,13 +332,13 @@ Public Class Form1
     End Sub
 
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
-        Dim IEList As HtmlElementCollection = WB1.Document.GetElementsByTagName("span")
-        For Each curElement As HtmlElement In IEList
+        Dim SpanList As HtmlElementCollection = WB1.Document.GetElementsByTagName("span")
+        For Each curElement As HtmlElement In SpanList
             ' A login error summary resets the flags and reruns Form1_Load. That rereads the
             ' settings and logs in again.
             If curElement.GetAttribute("ID").Equals("err_Summary") Then
                 FirstRun = True
-                FirstRun1 = False
+                SecondRun = False
 
                 Timer1.Enabled = False
                 Timer2.Enabled = False
