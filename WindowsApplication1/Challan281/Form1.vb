@@ -3,7 +3,7 @@ Imports SHDocVw
 
 Public Class Form1
     Dim FirstRun As Boolean = False
-    Dim FirstRun1 As Boolean = False
+    Dim SecondRun As Boolean = False
     Dim GLDrive As String = "C:\"
     Private Sub GetGlDrive()
         Dim strPath As String = Application.StartupPath
@@ -59,19 +59,19 @@ Public Class Form1
     ''' </summary>
     Private Sub WB1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WB1.DocumentCompleted
         ' A missing element or attribute is skipped silently. If the click target is absent,
-        ' FirstRun1 is still set, so the next loaded page gets filled anyway.
+        ' SecondRun is still set, so the next loaded page gets filled anyway.
         On Error Resume Next
         Dim document As HtmlDocument
         'Selecting 28-Prime
         If FirstRun Then
             FirstRun = False
-            FirstRun1 = True
+            SecondRun = True
             document = WB1.Document
             Dim element As HtmlElement = document.GetElementById("281")
             element.RaiseEvent("OnClick")
 
-        ElseIf FirstRun1 Then
-            FirstRun1 = False
+        ElseIf SecondRun Then
+            SecondRun = False
             document = WB1.Document
             ' Must run before the path is built, since it sets GLDrive.
             Call GetGlDrive()

@@ -72,7 +72,7 @@ Public Class clsIniFile
         Dim sr As System.IO.StreamReader
         Dim strVal As String = ""
         Dim parts() As String = New String(-1) {}
-        Dim bFlag As Boolean = False
+        Dim bFound As Boolean = False
         Dim strLine As String
         Dim strFullPath As String = strIniFile
 
@@ -104,7 +104,7 @@ Public Class clsIniFile
                             ' Required key found
                             ' Split the string and get value
                             parts = Split(strLine, "=")
-                            bFlag = True
+                            bFound = True
                             Exit Do
 
                             ' We might have reached end of section (a blank line or the next
@@ -124,7 +124,7 @@ Public Class clsIniFile
         Catch ex As Exception
 
         End Try
-        If bFlag Then
+        If bFound Then
             ' The value is the text between the first and second "=", with no trimming. For
             ' example, "NAME = x" yields " x".
             GetValue = parts(1)
@@ -140,32 +140,32 @@ Public Class clsIniFile
 
     ' Returns the given section as an array
     Public Function GetSection(ByVal strSection As String)
-        Dim lValue As Long
+        Dim lLength As Long
         Dim strBuffer As String
 
         strBuffer = Space(BufferSize)
 
-        lValue = GetPrivateProfileSection(strSection, strBuffer, BufferSize, strIniFile)
+        lLength = GetPrivateProfileSection(strSection, strBuffer, BufferSize, strIniFile)
 
         ' The API separates entries with Chr(0), and the count it returns includes the last
         ' entry's terminator. So "A=1\0B=2\0" splits into "A=1", "B=2" and "". A missing section
         ' returns 0 characters and a one-element array holding "".
-        GetSection = Split(Left(strBuffer, CInt(lValue)), Chr(0))
+        GetSection = Split(Left(strBuffer, CInt(lLength)), Chr(0))
     End Function
 
     ' Returns keys of given section as an array
     Public Function GetSectionKeys(ByVal strSection As String)
-        Dim lValue As Long
+        Dim lLength As Long
         Dim strBuffer As String
 
         strBuffer = Space(BufferSize)
 
         ' Passing a null key name makes the API list every key name in the section. The result is
         ' split the same way as in GetSection.
-        lValue = GetPrivateProfileString(strSection, vbNullString, vbNullString, strBuffer, BufferSize, strIniFile)
+        lLength = GetPrivateProfileString(strSection, vbNullString, vbNullString, strBuffer, BufferSize, strIniFile)
 
         ' Returns array of keys, ignoring values
-        GetSectionKeys = Split(Left(strBuffer, CInt(lValue)), Chr(0))
+        GetSectionKeys = Split(Left(strBuffer, CInt(lLength)), Chr(0))
     End Function
 
 #End Region
