@@ -33,7 +33,7 @@ Partial Public Class Req16A
     End Sub
     Protected Sub btnLoad_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLoad.Click
         Dim strResponse As String = Nothing
-        Dim sUrl As String = Nothing, sReforgURL As String = Nothing
+        Dim sUrl As String = Nothing, sRefUrl As String = Nothing
         Dim viewstate As String = Nothing, authcode As String = Nothing
         Dim Tan As String = Nothing
         Dim sResult As String = ObjM.ChkInternet()
@@ -52,9 +52,9 @@ Partial Public Class Req16A
             Dim FYear As String = Nothing
             Dim sQrtly As String = Nothing
             Dim formType As String = Nothing
-            Dim ResNo As String = Nothing
+            Dim RcptNo As String = Nothing
             Dim BsrCode As String = Nothing
-            Dim ChlnCS As String = Nothing
+            Dim ChlnNo As String = Nothing
             Dim Chlndt As String = Nothing
             Dim ChlnAmt As String = Nothing
             Dim pan1 As String = Nothing
@@ -70,9 +70,9 @@ Partial Public Class Req16A
                 FYear = Session("Fyr").ToString()
                 sQrtly = Session("Qtr").ToString()
                 formType = Session("Frmtype").ToString()
-                ResNo = Session("RcptNo").ToString()
+                RcptNo = Session("RcptNo").ToString()
                 BsrCode = Session("BsrCode").ToString()
-                ChlnCS = Session("CNo").ToString()
+                ChlnNo = Session("CNo").ToString()
                 Chlndt = Session("Cdate").ToString()
                 ChlnAmt = Session("CAmt").ToString()
                 pan1 = Session("P1").ToString()
@@ -102,14 +102,14 @@ Partial Public Class Req16A
                 spnInfo.InnerText = ""
                 Exit Sub
             End If
-            sReforgURL = "https://www.tdscpc.gov.in/app"
+            sRefUrl = "https://www.tdscpc.gov.in/app"
             sUrl = "https://www.tdscpc.gov.in/app/ded/download16a.xhtml"
             Try
-                strResponse = ObjM.GetWebResponseString(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, " + "application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml," + "text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
+                strResponse = ObjM.GetWebResponseString(sUrl, sRefUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, " + "application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml," + "text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
                 ' The portal form only accepts a post that carries the ViewState from the page
                 ' just fetched. Each step below therefore reads it again from the latest response.
                 viewstate = ObjM.GetFieldValue(strResponse, "javax.faces.ViewState", False, True)
-            Catch generatedExceptionName As Exception
+            Catch ex As Exception
                 ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                 spnInfo.InnerText = ""
                 Exit Sub
@@ -127,20 +127,20 @@ Partial Public Class Req16A
 
             ' Each request sends the previous URL as its referrer, so the order of these
             ' assignments matters.
-            sReforgURL = sUrl
+            sRefUrl = sUrl
             sUrl = "https://www.tdscpc.gov.in/app/ded/download16a.xhtml"
             Try
                 ' Redirects are not followed automatically. The Location header is read and
                 ' fetched by hand with a GET. Any exception in this chain, including a missing
                 ' Location, ends in the Catch.
-                webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-                sReforgURL = sUrl
+                webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+                sRefUrl = sUrl
                 sUrl = webResponse.Headers!Location
                 webResponse.Close()
-                webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
+                webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
                 strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
                 webResponse.Close()
-            Catch generatedExceptionName As Exception
+            Catch ex As Exception
                 ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                 spnInfo.InnerText = ""
                 Exit Sub
@@ -170,23 +170,23 @@ Partial Public Class Req16A
                 sPostString += "&j_id1972728517_7cc7de5f=Submit"
                 sPostString += "&deducteeDetails_SUBMIT=1"
                 sPostString += "&javax.faces.ViewState=" + viewstate
-                sReforgURL = sUrl
+                sRefUrl = sUrl
                 sUrl = "https://www.tdscpc.gov.in/app/ded/form16adetls.xhtml"
                 Try
                     ' This post is followed by two redirects in turn, one more than the bulk
                     ' request above.
-                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-                    sReforgURL = sUrl
+                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+                    sRefUrl = sUrl
                     sUrl = webResponse.Headers!Location
                     webResponse.Close()
-                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
-                    sReforgURL = sUrl
+                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
+                    sRefUrl = sUrl
                     sUrl = webResponse.Headers!Location
                     webResponse.Close()
-                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
+                    webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
                     strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
                     webResponse.Close()
-                Catch generatedExceptionName As Exception
+                Catch ex As Exception
                     ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                     spnInfo.InnerText = ""
                     Exit Sub
@@ -205,7 +205,7 @@ Partial Public Class Req16A
                 sPostString += "&finYr=" + FYear.Trim()
                 sPostString += "&qrtr=" + sQrtly.Trim()
                 sPostString += "&tan=" + Tan.Trim()
-                sPostString += "&token=" + ResNo.Trim()
+                sPostString += "&token=" + RcptNo.Trim()
                 ' These flags are fixed constants and are sent unchanged whatever the saved
                 ' challan details are.
                 sPostString += "&isChlnNil=true"
@@ -215,7 +215,7 @@ Partial Public Class Req16A
                 sPostString += "&bkEntryFlgChk=false"
                 sPostString += "&bsr=" + BsrCode.Trim()
                 sPostString += "&dtoftaxdep=" + Chlndt.Trim()
-                sPostString += "&csn=" + ChlnCS.Trim()
+                sPostString += "&csn=" + ChlnNo.Trim()
                 sPostString += "&chlnamt=" + ChlnAmt.Trim()
                 sPostString += "&panAmtValue=false"
                 ' There are always exactly three PAN/amount pairs, one for each of the session
@@ -229,11 +229,11 @@ Partial Public Class Req16A
                 sPostString += "&clickKYC=Proceed"
                 sPostString += "&dedkyc_SUBMIT=1"
                 sPostString += "&javax.faces.ViewState=" + viewstate
-                sReforgURL = sUrl
+                sRefUrl = sUrl
                 sUrl = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml"
                 Try
-                    strResponse = ObjM.GetWebResponseString(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-                Catch generatedExceptionName As Exception
+                    strResponse = ObjM.GetWebResponseString(sUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+                Catch ex As Exception
                     ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                     spnInfo.InnerText = ""
                     Exit Sub
@@ -257,15 +257,15 @@ Partial Public Class Req16A
                     sPostString += "&redirect=Proceed with Transaction"
                     sPostString += "&dedkyc_SUBMIT=1"
                     sPostString += "&javax.faces.ViewState=" + viewstate
-                    sReforgURL = sUrl
+                    sRefUrl = sUrl
                     sUrl = "https://www.tdscpc.gov.in/app/ded/kyc3confirm.xhtml"
                     Try
-                        webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+                        webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
 
-                        sReforgURL = sUrl
+                        sRefUrl = sUrl
                         sUrl = webResponse.Headers!Location
                         webResponse.Close()
-                        webResponse = ObjM.GetWebRespStopRedirection(sUrl, sReforgURL, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
+                        webResponse = ObjM.GetWebRespStopRedirection(sUrl, sRefUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, " + "application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, Nothing, Nothing)
 
                         strResponse = (New StreamReader(webResponse.GetResponseStream())).ReadToEnd()
                         webResponse.Close()
@@ -279,7 +279,7 @@ Partial Public Class Req16A
                             ShowOutput(strResponse)
                             spnInfo.InnerText = ""
                         End If
-                    Catch generatedExceptionName As Exception
+                    Catch ex As Exception
                         ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                         spnInfo.InnerText = ""
                         Exit Sub
