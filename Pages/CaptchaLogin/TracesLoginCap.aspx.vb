@@ -50,7 +50,7 @@ Public Class MDATracesLogin
                     Dim sPan As String = Nothing
                     Dim sDOB As String = Nothing
                     Dim sDesig As String = Nothing
-                    Dim sNP As String = Nothing
+                    Dim sNewPwd As String = Nothing
                     Dim sMob As String = Nothing
                     Dim sEmail As String = Nothing
                     If Not Request.Params("PAN") Is Nothing Then
@@ -71,7 +71,7 @@ Public Class MDATracesLogin
 
                     If Not Request.Params("NPwd") Is Nothing Then
                         If Request.Params("NPwd").Trim() <> "" Then
-                            sNP = Request.Params("NPwd").Trim()
+                            sNewPwd = Request.Params("NPwd").Trim()
                         End If
                     End If
 
@@ -86,7 +86,7 @@ Public Class MDATracesLogin
                         End If
                     End If
 
-                    If sPan Is Nothing Or sDOB Is Nothing Or sDesig Is Nothing Or sNP Is Nothing Or sMob Is Nothing Or sEmail Is Nothing Then
+                    If sPan Is Nothing Or sDOB Is Nothing Or sDesig Is Nothing Or sNewPwd Is Nothing Or sMob Is Nothing Or sEmail Is Nothing Then
                         ShowOutput("<center><b><span class=""clsRed"">INVALID USE OF URL....</span></b></center>")
                         Exit Sub
                     End If
@@ -106,7 +106,7 @@ Public Class MDATracesLogin
                     Session("Pan") = sPan
                     Session("DOB") = sDOB
                     Session("Desig") = sDesig
-                    Session("NewPwd") = sNP
+                    Session("NewPwd") = sNewPwd
                     Session("Mob") = sMob
                     Session("Email") = sEmail
 
@@ -188,21 +188,21 @@ Public Class MDATracesLogin
                         ShowOutput("<center><b><span class=""clsRed"">INVALID USE OF URL....</span></b></center>")
                         Exit Sub
                     End If
-                    Dim Fpan() As Char = {"$"}
+                    Dim arySeparator() As Char = {"$"}
 
-                    Dim aryP1 As Array
-                    Dim aryA1 As Array
+                    Dim aryPans As Array
+                    Dim aryAmts As Array
 
                     ' Two more "$" give the missing PANs and amounts as empty, when fewer than three are listed.
-                    aryP1 = (sp123 & "$$").Split(Fpan)
-                    aryA1 = (sa123 & "$$").Split(Fpan)
+                    aryPans = (sp123 & "$$").Split(arySeparator)
+                    aryAmts = (sa123 & "$$").Split(arySeparator)
 
-                    sp1 = Trim(aryP1.GetValue(0))
-                    sp2 = Trim(aryP1.GetValue(1))
-                    sp3 = Trim(aryP1.GetValue(2))
-                    sa1 = Trim(aryA1.GetValue(0))
-                    sa2 = Trim(aryA1.GetValue(1))
-                    sa3 = Trim(aryA1.GetValue(2))
+                    sp1 = Trim(aryPans.GetValue(0))
+                    sp2 = Trim(aryPans.GetValue(1))
+                    sp3 = Trim(aryPans.GetValue(2))
+                    sa1 = Trim(aryAmts.GetValue(0))
+                    sa2 = Trim(aryAmts.GetValue(1))
+                    sa3 = Trim(aryAmts.GetValue(2))
                     If sRn.Length <> 15 Then
                         ShowOutput("<center><b><span class=""clsRed"">Invalid Provisional Receipt Number(Token No.)</span></b></center>")
                         Exit Sub
@@ -234,21 +234,21 @@ Public Class MDATracesLogin
                     Session("A2") = sa2
                     Session("A3") = sa3
                 ElseIf hdnPview.Value.Contains("SpDown") And hdnPview.Value <> "" Then
-                    Dim sbDwn() As Char = {"$"}
+                    Dim arySeparator() As Char = {"$"}
 
-                    Dim aryDwn As Array
+                    Dim aryParts As Array
                     Dim sTag As String
-                    Dim sPrno As String
-                    Dim sAgnm As String
                     Dim sFyr As String
-                    Dim smode As String
-                    aryDwn = (hdnPview.Value & "$$$$").Split(sbDwn)
-                    sTag = Trim(aryDwn.GetValue(0))
-                    sPrno = Trim(aryDwn.GetValue(1))
-                    sAgnm = Trim(aryDwn.GetValue(2))
-                    sFyr = Trim(aryDwn.GetValue(3))
-                    smode = Trim(aryDwn.GetValue(4))
-                    If sPrno = "" Or sAgnm = "" Or sFyr = "" Or smode = "" Then
+                    Dim sQtr As String
+                    Dim sFormType As String
+                    Dim sDownType As String
+                    aryParts = (hdnPview.Value & "$$$$").Split(arySeparator)
+                    sTag = Trim(aryParts.GetValue(0))
+                    sFyr = Trim(aryParts.GetValue(1))
+                    sQtr = Trim(aryParts.GetValue(2))
+                    sFormType = Trim(aryParts.GetValue(3))
+                    sDownType = Trim(aryParts.GetValue(4))
+                    If sFyr = "" Or sQtr = "" Or sFormType = "" Or sDownType = "" Then
                         ShowOutput("<center><b><span class=""clsRed"">INVALID USE OF URL....</span></b></center>")
                         Exit Sub
                     End If
@@ -256,18 +256,18 @@ Public Class MDATracesLogin
                     Session("SpSess") = hdnPview.Value.Trim
                     hdnPview.Value = "SpDown"
                 ElseIf hdnPview.Value.Contains("PList") And hdnPview.Value <> "" Then
-                    Dim sbDwn() As Char = {"$"}
+                    Dim arySeparator() As Char = {"$"}
 
-                    Dim aryDwn() As String
-                    aryDwn = (hdnPview.Value & "$").Split(sbDwn)
-                    Session("PlistPath") = aryDwn(1).Trim
+                    Dim aryParts() As String
+                    aryParts = (hdnPview.Value & "$").Split(arySeparator)
+                    Session("PlistPath") = aryParts(1).Trim
                     hdnPview.Value = "Plist"
                 ElseIf hdnPview.Value.Contains("UnConCh") And hdnPview.Value <> "" Then
-                    Dim sbDwn() As Char = {"$"}
+                    Dim arySeparator() As Char = {"$"}
 
-                    Dim aryDwn() As String
-                    aryDwn = (hdnPview.Value & "$").Split(sbDwn)
-                    Session("ppath") = aryDwn(1).Trim
+                    Dim aryParts() As String
+                    aryParts = (hdnPview.Value & "$").Split(arySeparator)
+                    Session("ppath") = aryParts(1).Trim
                     hdnPview.Value = "UnConCh"
                 End If
 

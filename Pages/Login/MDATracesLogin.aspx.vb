@@ -90,9 +90,9 @@ Public Class MDATracesLogin
                     Session("Mob") = sMobNo
                     Session("Email") = sEmail
                 ElseIf hdnPview.Value = "Conso" OrElse hdnPview.Value = "Just" OrElse hdnPview.Value = "Req16A" OrElse hdnPview.Value = "Req16" Then
-                    Dim sFY As String = Nothing, sQtr As String = Nothing, sFotype As String = Nothing
-                    Dim sRecNo As String = Nothing, sBsrCode As String = Nothing, sCheqNo As String = Nothing
-                    Dim sCheqDate As String = Nothing, sCheqAmt As String = Nothing
+                    Dim sFY As String = Nothing, sQtr As String = Nothing, sFormType As String = Nothing
+                    Dim sRecNo As String = Nothing, sBsrCode As String = Nothing, sChallanNo As String = Nothing
+                    Dim sChallanDate As String = Nothing, sChallanAmt As String = Nothing
                     Dim sPans As String = Nothing
                     Dim sAmts As String = Nothing
                     Dim sPan1 As String = Nothing
@@ -114,7 +114,7 @@ Public Class MDATracesLogin
                     End If
                     If Not Request.Params("FT") Is Nothing Then
                         If Request.Params("FT").Trim() <> "" Then
-                            sFotype = Request.Params("FT").Trim()
+                            sFormType = Request.Params("FT").Trim()
                         End If
                     End If
 
@@ -130,17 +130,17 @@ Public Class MDATracesLogin
                     End If
                     If Not Request.Params("CN") Is Nothing Then
                         If Request.Params("CN").Trim() <> "" Then
-                            sCheqNo = Request.Params("CN").Trim().ToUpper()
+                            sChallanNo = Request.Params("CN").Trim().ToUpper()
                         End If
                     End If
                     If Not Request.Params("CD") Is Nothing Then
                         If Request.Params("CD").Trim() <> "" Then
-                            sCheqDate = Request.Params("CD").Trim()
+                            sChallanDate = Request.Params("CD").Trim()
                         End If
                     End If
                     If Not Request.Params("CA") Is Nothing Then
                         If Request.Params("CA").Trim() <> "" Then
-                            sCheqAmt = Request.Params("CA").Trim()
+                            sChallanAmt = Request.Params("CA").Trim()
                         End If
                     End If
                     If Not Request.Params("P123") Is Nothing Then
@@ -153,21 +153,21 @@ Public Class MDATracesLogin
                             sAmts = Request.Params("A123").Trim()
                         End If
                     End If
-                    If sFY Is Nothing OrElse sQtr Is Nothing OrElse sFotype Is Nothing OrElse sRecNo Is Nothing OrElse sBsrCode Is Nothing OrElse sCheqNo Is Nothing OrElse sCheqDate Is Nothing OrElse sCheqAmt Is Nothing OrElse sPans Is Nothing OrElse sAmts Is Nothing Then
+                    If sFY Is Nothing OrElse sQtr Is Nothing OrElse sFormType Is Nothing OrElse sRecNo Is Nothing OrElse sBsrCode Is Nothing OrElse sChallanNo Is Nothing OrElse sChallanDate Is Nothing OrElse sChallanAmt Is Nothing OrElse sPans Is Nothing OrElse sAmts Is Nothing Then
                         ShowOutput("<center><b><span class=""clsRed"">INVALID USE OF URL....</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                         Exit Sub
                     End If
-                    Dim sVal(0) As Char, sValS() As String
-                    sVal(0) = "$"
+                    Dim aSeparator(0) As Char, aPans() As String
+                    aSeparator(0) = "$"
                     ' Two more "$" give the missing PANs and amounts as empty, when fewer than three are listed.
-                    sValS = (sPans & "$$").Split(sVal)
-                    Dim sValS1() As String = (sAmts & "$$").Split(sVal)
-                    sPan1 = Trim(sValS.GetValue(0))
-                    sPan2 = Trim(sValS.GetValue(1))
-                    sPan3 = Trim(sValS.GetValue(2))
-                    sAmt1 = Trim(sValS1.GetValue(0))
-                    sAmt2 = Trim(sValS1.GetValue(1))
-                    sAmt3 = Trim(sValS1.GetValue(2))
+                    aPans = (sPans & "$$").Split(aSeparator)
+                    Dim aAmts() As String = (sAmts & "$$").Split(aSeparator)
+                    sPan1 = Trim(aPans.GetValue(0))
+                    sPan2 = Trim(aPans.GetValue(1))
+                    sPan3 = Trim(aPans.GetValue(2))
+                    sAmt1 = Trim(aAmts.GetValue(0))
+                    sAmt2 = Trim(aAmts.GetValue(1))
+                    sAmt3 = Trim(aAmts.GetValue(2))
 
 
                     If sRecNo.Length <> 15 Then
@@ -178,7 +178,7 @@ Public Class MDATracesLogin
                         ShowOutput("<center><b><span class=""clsRed"">Invalid BSR Code...<br/>Please check the BSR code of the bank branch through which remittance is made</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                         Exit Sub
                     End If
-                    If sCheqDate.Length <> 11 Then
+                    If sChallanDate.Length <> 11 Then
                         ShowOutput("<center><b><span class=""clsRed"">Invalid Date of Deposit</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                         Exit Sub
                     End If
@@ -188,12 +188,12 @@ Public Class MDATracesLogin
                     End If
                     Session("Fyr") = sFY
                     Session("Qtr") = sQtr
-                    Session("Frmtype") = sFotype
+                    Session("Frmtype") = sFormType
                     Session("RcptNo") = sRecNo
                     Session("BsrCode") = sBsrCode
-                    Session("CNo") = sCheqNo
-                    Session("Cdate") = sCheqDate
-                    Session("CAmt") = sCheqAmt
+                    Session("CNo") = sChallanNo
+                    Session("Cdate") = sChallanDate
+                    Session("CAmt") = sChallanAmt
                     Session("P1") = sPan1
                     Session("P2") = sPan2
                     Session("P3") = sPan3
@@ -202,26 +202,26 @@ Public Class MDATracesLogin
                     Session("A3") = sAmt3
 
                 ElseIf hdnPview.Value.Contains("SpDown") Then
-                    Dim sVal(0) As Char, sValS() As String
-                    sVal(0) = "$"
-                    sValS = (hdnPview.Value & "$$$$").Split(sVal)
-                    'Fy,Type,TAN,Status,FileId
-                    Dim sFy As String = Trim(sValS.GetValue(0))
-                    Dim sTyp As String = Trim(sValS.GetValue(1))
-                    Dim sTan As String = Trim(sValS.GetValue(2))
-                    Dim sStat As String = Trim(sValS.GetValue(3))
-                    Dim sFileId As String = Trim(sValS.GetValue(4))
-                    If sTyp = "" OrElse sTan = "" OrElse sStat = "" OrElse sFileId = "" Then
+                    Dim aSeparator(0) As Char, aParts() As String
+                    aSeparator(0) = "$"
+                    aParts = (hdnPview.Value & "$$$$").Split(aSeparator)
+                    'SpDown,Fy,Quarter,FormType,DownloadType
+                    Dim sTag As String = Trim(aParts.GetValue(0))
+                    Dim sFy As String = Trim(aParts.GetValue(1))
+                    Dim sQtr As String = Trim(aParts.GetValue(2))
+                    Dim sFormType As String = Trim(aParts.GetValue(3))
+                    Dim sDownType As String = Trim(aParts.GetValue(4))
+                    If sFy = "" OrElse sQtr = "" OrElse sFormType = "" OrElse sDownType = "" Then
                         ShowOutput("<center><b><span class=""clsRed"">INVALID USE OF URL....</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
                         Exit Sub
                     End If
                     Session("SpSess") = hdnPview.Value.Trim
                     hdnPview.Value = "SpDown"
                 ElseIf hdnPview.Value.Contains("PList") Then
-                    Dim sVal(0) As Char, sValS() As String
-                    sVal(0) = "$"
-                    sValS = (hdnPview.Value & "$").Split(sVal)
-                    Session("PlistPath") = sValS(1).Trim()
+                    Dim aSeparator(0) As Char, aParts() As String
+                    aSeparator(0) = "$"
+                    aParts = (hdnPview.Value & "$").Split(aSeparator)
+                    Session("PlistPath") = aParts(1).Trim()
                     hdnPview.Value = "Plist"
 
                 End If
@@ -295,11 +295,11 @@ Public Class MDATracesLogin
         sPostString += "&clickLogin=Go"
         sRefUrl = "https://www.tdscpc.gov.in/app/login.xhtml"
         sPostUrl = "https://www.tdscpc.gov.in/app/j_security_check"
-        Dim ccCookie1 As CookieContainer = DirectCast(Session("Cc"), CookieContainer)
+        Dim ccLogin As CookieContainer = DirectCast(Session("Cc"), CookieContainer)
         Try
-            sPageHtml = ObjM.GetWebResponseString(sPostUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie1, "application/x-www-form-urlencoded", sPostString)
+            sPageHtml = ObjM.GetWebResponseString(sPostUrl, sRefUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccLogin, "application/x-www-form-urlencoded", sPostString)
             Session.Remove("Cc")
-            Session("Cc") = ccCookie1
+            Session("Cc") = ccLogin
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""

@@ -91,15 +91,15 @@ Partial Public Class PanVerification
             spnInfo.InnerText = "" : Exit Sub
         End If
     End Sub
-    Public Function getTabData(ByVal sPageHtml As String, ByVal sFieldId As String) As String
+    Public Function getTabData(ByVal sPageHtml As String, ByVal sClass As String) As String
         Dim sRet As String = String.Empty, sStr As String = String.Empty
         Dim iPos As Integer = 0 : Dim iEPos As Integer = 0
         Dim sRetVal As String = Nothing
-        sFieldId = "class=""" + sFieldId + """"
-        If sPageHtml.Contains(sFieldId) Then
-            iPos = sPageHtml.IndexOf(sFieldId)
+        sClass = "class=""" + sClass + """"
+        If sPageHtml.Contains(sClass) Then
+            iPos = sPageHtml.IndexOf(sClass)
             If iPos >= 0 Then
-                sStr = sFieldId
+                sStr = sClass
                 Do
                     Try
                         sStr = sPageHtml.Substring(iPos - 1, 6)
