@@ -13,7 +13,7 @@ public partial class TDSDirectLogin : System.Web.UI.Page
         {
             string sUserName = "";
             string sPassword = "";
-            string sToken = "";
+            string sTan = "";
 
             string sCodeVal = "";
             string sNewCodeVal = "";
@@ -30,7 +30,7 @@ public partial class TDSDirectLogin : System.Web.UI.Page
 
             if (Request.Params["T"] != null && Request.Params["T"].Trim() != "")
             {
-                sToken = Request.Params["T"].Trim().ToUpper();
+                sTan = Request.Params["T"].Trim().ToUpper();
             }
 
             if (Request.Params["SCode"] != null && Request.Params["SCode"].Trim() != "")
@@ -50,7 +50,7 @@ public partial class TDSDirectLogin : System.Web.UI.Page
             }
 
 
-            if (sUserName.Length == 0 || sPassword.Length == 0 || sToken.Length == 0)
+            if (sUserName.Length == 0 || sPassword.Length == 0 || sTan.Length == 0)
             {
                 ShowOutput("<center><b><span class=\"clsRed\">INVALID USE OF URL....</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                 return;
@@ -60,7 +60,7 @@ public partial class TDSDirectLogin : System.Web.UI.Page
             string[] sArrVal = new string[3];
             sArrVal[0] = sUserName;
             sArrVal[1] = sPassword;
-            sArrVal[2] = sToken;
+            sArrVal[2] = sTan;
 
             Session["ArrVal"] = sArrVal;
 
@@ -87,7 +87,7 @@ public partial class TDSDirectLogin : System.Web.UI.Page
 
             string sUserName = sArrVal[0];
             string sPassword = sArrVal[1];
-            string sToken = sArrVal[2];
+            string sTan = sArrVal[2];
 
             double dNumer = Convert.ToDouble(DateTime.Now.ToString("yyyyddHHMM")) * 941.27;
 

@@ -68,7 +68,7 @@ Partial Class ProUpdate
             Page.ClientScript.RegisterStartupScript(Page.[GetType](), "jsstring", "Init();", True)
         End If
     End Sub
-    Private Function Checklogin(a1 As String, a2 As String, a3 As String, a4 As String, a5 As String) As String
+    Private Function Checklogin(sUsrId As String, sPwd As String, sDesig As String, sNwPwd As String, sEmail As String) As String
         Try
             Dim oRequest As HttpWebRequest = DirectCast(WebRequest.Create("http://www.google.com"), HttpWebRequest)
             oRequest.Timeout = 30000
@@ -80,7 +80,7 @@ Partial Class ProUpdate
             Return "You are not Connected to Internet.Please check your Internet Connection to use Online Activities..."
         End Try
 
-        If a1 <> "" AndAlso a2 <> "" AndAlso a3 <> "" AndAlso a4 <> "" AndAlso a5 <> "" Then
+        If sUsrId <> "" AndAlso sPwd <> "" AndAlso sDesig <> "" AndAlso sNwPwd <> "" AndAlso sEmail <> "" Then
             Return "OK"
         Else
             Return "INVALID USE OF URL...."

@@ -69,16 +69,16 @@ public partial class ConsoReq : System.Web.UI.Page
         string sUrl = null;
         string sReferer = null;
         string sViewState = null;
-        string sFVal = null;
+        string sTan = null;
         string sAuthCode = null;
 
         // Any answer other than exactly "OK" stops the request, and the returned text is shown as
         // it stands.
-        string resChkin = ObjM.ChkInternet();
+        string sChkInternet = ObjM.ChkInternet();
 
-        if (resChkin != "OK")
+        if (sChkInternet != "OK")
         {
-            spnInfo.InnerText = resChkin;
+            spnInfo.InnerText = sChkInternet;
             return;
         }
 
@@ -207,7 +207,7 @@ public partial class ConsoReq : System.Web.UI.Page
         // The TAN is not taken from session. It is read from the page the portal returns, so the
         // tan field below is whatever value that page carries.
         sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", false, true);
-        sFVal = ObjM.GetFieldValue(sResult, "tan", false, false);
+        sTan = ObjM.GetFieldValue(sResult, "tan", false, false);
 
         // The verification form starts with an empty authcode, because the portal issues one only
         // after this step passes. isChlnNil, dedCount=3 and the false flags are sent as fixed
@@ -225,7 +225,7 @@ public partial class ConsoReq : System.Web.UI.Page
 
         sPostString = sPostString + "&qrtr=" + HttpUtility.UrlEncode(sQtr.Trim());
 
-        sPostString = sPostString + "&tan=" + HttpUtility.UrlEncode(sFVal.Trim());
+        sPostString = sPostString + "&tan=" + HttpUtility.UrlEncode(sTan.Trim());
 
         // The session value RcptNo is posted as the token field.
         sPostString = sPostString + "&token=" + HttpUtility.UrlEncode(sRcptNo.Trim());

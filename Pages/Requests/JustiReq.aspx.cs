@@ -62,15 +62,15 @@ public partial class JustiReq : System.Web.UI.Page
         string sUrl = null;
         string sReferer = null;
         string sViewState = null;
-        string sFVal = null;
+        string sTan = null;
         string sAuthCode = null;
 
         // Any result other than "OK" is shown to the user and stops the chain.
-        string resChkin = ObjM.ChkInternet();
+        string sChkInternet = ObjM.ChkInternet();
 
-        if (resChkin != "OK")
+        if (sChkInternet != "OK")
         {
-            spnInfo.InnerText = resChkin;
+            spnInfo.InnerText = sChkInternet;
             return;
         }
 
@@ -176,7 +176,7 @@ public partial class JustiReq : System.Web.UI.Page
             sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", false, true);
             // The TAN comes from this returned page, not from session, and is posted back in the
             // verification step.
-            sFVal = ObjM.GetFieldValue(sResult, "tan", false, false);
+            sTan = ObjM.GetFieldValue(sResult, "tan", false, false);
         }
         catch (Exception exce)
         {
@@ -200,7 +200,7 @@ public partial class JustiReq : System.Web.UI.Page
 
         sPostString = sPostString + "&qrtr=" + HttpUtility.UrlEncode(sQtr.Trim());
 
-        sPostString = sPostString + "&tan=" + HttpUtility.UrlEncode(sFVal.Trim());
+        sPostString = sPostString + "&tan=" + HttpUtility.UrlEncode(sTan.Trim());
 
         sPostString = sPostString + "&token=" + HttpUtility.UrlEncode(sRcptNo.Trim());
 

@@ -73,7 +73,7 @@ Partial Public Class DownAll
 
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
 
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             sBaseRes = "{""page"":""E"",""Error"":""Error Occured While Resolving Url""}"
         End Try
 
@@ -82,7 +82,7 @@ Partial Public Class DownAll
         Try
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", ccCookie, Nothing, Nothing)
             Session("Cc") = ccCookie
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             Session("Cc") = ccCookie
             sBaseRes = "{""page"":""E"",""Error"":""Error Occured While Resolving Url""}"
         End Try
@@ -134,7 +134,7 @@ Partial Public Class DownAll
             Response.BinaryWrite(filedata)
             Response.Flush()
             Response.[End]()
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             If HttpWResp IsNot Nothing Then HttpWResp.Close()
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""

@@ -24,7 +24,7 @@ Partial Public Class JustiReq
         Dim reqUrl As String = Nothing
         Dim refUrl As String = Nothing
         Dim sTan As String = Nothing
-        Dim sVs As String = Nothing
+        Dim sViewState As String = Nothing
         Dim sAuth As String = Nothing
         Dim sError As String = ObjM.ChkInternet()
         If sError <> "OK" Then
@@ -88,8 +88,8 @@ Partial Public Class JustiReq
         reqUrl = "https://www.tdscpc.gov.in/app/ded/justrepdwnld.xhtml"
         Try
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
-            sVs = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
-        Catch generatedExceptionName As Exception
+            sViewState = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
@@ -101,14 +101,14 @@ Partial Public Class JustiReq
         sPostString &= "&frmType=" & sFrmtype.Trim
         sPostString &= "&download_justReport=Go"
         sPostString += "&justificationForm_SUBMIT=1"
-        sPostString += "&javax.faces.ViewState=" & sVs
+        sPostString += "&javax.faces.ViewState=" & sViewState
         refUrl = reqUrl
         reqUrl = "https://www.tdscpc.gov.in/app/ded/downloadreqspec.xhtml?dt=6&qr=" + sQtr.Trim() + "&fy=" + sFyr.Trim() + "&ft=" + sFrmtype.Trim()
         Try
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-            sVs = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
+            sViewState = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
             sTan = ObjM.GetFieldValue(sBaseRes, "tan", False, False)
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
@@ -142,13 +142,13 @@ Partial Public Class JustiReq
         sPostString += "&amt3=" & sA3.Trim
         sPostString += "&clickKYC=Proceed"
         sPostString += "&dedkyc_SUBMIT=1"
-        sPostString += "&javax.faces.ViewState=" & sVs
+        sPostString += "&javax.faces.ViewState=" & sViewState
 
         refUrl = reqUrl
         reqUrl = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml"
         Try
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
@@ -159,14 +159,14 @@ Partial Public Class JustiReq
             spnInfo.InnerText = ""
             Exit Sub
         End If
-        sVs = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
+        sViewState = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
         sAuth = ObjM.GetFieldValue(sBaseRes, "authcode", False, False)
 
         sPostString = String.Empty
         sPostString += "authcode=" & sAuth.Trim()
         sPostString += "&redirect=Proceed with Transaction"
         sPostString += "&dedkyc_SUBMIT=1"
-        sPostString += "&javax.faces.ViewState=" & sVs
+        sPostString += "&javax.faces.ViewState=" & sViewState
 
         refUrl = reqUrl
         reqUrl = "https://www.tdscpc.gov.in/app/CreateDwnldReqServlet?fy=" + sFyr.Trim() + "&qr=" + sQtr.Trim() + "&ft=" + sFrmtype.Trim() + "&dt=6"
@@ -182,7 +182,7 @@ Partial Public Class JustiReq
                 spnInfo.InnerText = ""
                 Exit Sub
             End If
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub

@@ -23,7 +23,7 @@ Partial Public Class ProUpdate
         Dim reqUrl As String = Nothing
         Dim refUrl As String = Nothing
         Dim sOrgCat As String = Nothing
-        Dim sVs As String = Nothing
+        Dim sViewState As String = Nothing
         Dim sPanOrg As String = Nothing
         Dim sError As String = ObjM.ChkInternet()
         If sError <> "OK" Then
@@ -65,8 +65,8 @@ Partial Public Class ProUpdate
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
             sOrgCat = ObjM.getOptionValue(sBaseRes, "categoryOfOrg")
             sPanOrg = ObjM.GetFieldValue(sBaseRes, "PANOfOrg", False, False)
-            sVs = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
-        Catch generatedExceptionName As Exception
+            sViewState = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
@@ -86,14 +86,14 @@ Partial Public Class ProUpdate
         sPostString &= "&emailId=" + HttpUtility.UrlEncode(sEmail.Trim())
         sPostString &= "&proceed=Proceed"
         sPostString &= "&deamProfileForm_SUBMIT=1"
-        sPostString &= "&javax.faces.ViewState=" + sVs
+        sPostString &= "&javax.faces.ViewState=" + sViewState
 
         refUrl = reqUrl
         reqUrl = "https://www.tdscpc.gov.in/app/deam/deamprofile.xhtml"
         Try
             sBaseRes = ObjM.GetWebResponseString(reqUrl, refUrl, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
-            sVs = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
-        Catch generatedExceptionName As Exception
+            sViewState = ObjM.GetFieldValue(sBaseRes, "javax.faces.ViewState", False, True)
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
@@ -103,7 +103,7 @@ Partial Public Class ProUpdate
 
         sPostString &= "submit=Submit"
         sPostString &= "&deamConfirmForm_SUBMIT=1"
-        sPostString &= "&javax.faces.ViewState=" + sVs
+        sPostString &= "&javax.faces.ViewState=" + sViewState
 
         reqUrl = "https://www.tdscpc.gov.in/app/deam/deamconfirm.xhtml"
         Try
@@ -125,7 +125,7 @@ Partial Public Class ProUpdate
                 ShowOutput(sBaseRes)
             End If
 
-        Catch generatedExceptionName As Exception
+        Catch ex As Exception
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub
