@@ -32,10 +32,10 @@ Partial Class Req27D
     End Sub
     Protected Sub btnLoad_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim sResult As String = Nothing
-        Dim sReferrer As String = Nothing
         Dim sURL As String = Nothing
-        Dim VS1 As String = Nothing
-        Dim VS2 As String = Nothing
+        Dim sReferrer As String = Nothing
+        Dim sViewState As String = Nothing
+        Dim sAuthCode As String = Nothing
         Dim TanVal As String = Nothing
         Dim PanValue As String = Nothing
         ' The connectivity check runs before anything is read from session. Any result other than
@@ -114,22 +114,22 @@ Partial Class Req27D
         End If
 
 
-        sReferrer = "https://www.tdscpc.gov.in/app/ded/download27d.xhtml"
-        sURL = "https://www.tdscpc.gov.in/app"
+        sURL = "https://www.tdscpc.gov.in/app/ded/download27d.xhtml"
+        sReferrer = "https://www.tdscpc.gov.in/app"
 
         Try
             ' This GET only fetches the starting form, to obtain its view state and renderPage1
             ' value for the bulk search post.
-            sResult = ObjM.GetWebResponseString(sReferrer, sURL, "GET", "image/gif, image/jpeg, image/pjpeg, " & _
+            sResult = ObjM.GetWebResponseString(sURL, sReferrer, "GET", "image/gif, image/jpeg, image/pjpeg, " & _
             "image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, " & _
             "application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
             "text/html,application/xhtml+xml,application/xml,text/css,application/javascript, " & _
             "application/ecmascript, application/x-ecmascript, */*", ccCookie, Nothing, Nothing)
 
             ' Every post in this chain sends the javax.faces.ViewState taken from the page just
-            ' received. VS1 must therefore be re-read from each response before the next body is
+            ' received. sViewState must therefore be re-read from each response before the next body is
             ' built.
-            VS1 = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
+            sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
 
         Catch
             ' Any exception in a step shows ObjM.reqUrl and ends the run, and no later step is
@@ -150,16 +150,16 @@ Partial Class Req27D
         sPostString = sPostString & "&bulkformType=" & SFrmtype.Trim()
         sPostString = sPostString & "&bulkGo=Go"
         sPostString = sPostString & "&bulkSearch_SUBMIT=1"
-        sPostString = sPostString & "&javax.faces.ViewState=" & VS1
+        sPostString = sPostString & "&javax.faces.ViewState=" & sViewState
 
 
         ' Each step moves the first address of the previous call into the second argument and sets
         ' a new first address. The calls must stay in this order because each one posts the view
         ' state of the page before it.
-        sURL = sReferrer
-        sReferrer = "https://www.tdscpc.gov.in/app/ded/download27d.xhtml"
+        sReferrer = sURL
+        sURL = "https://www.tdscpc.gov.in/app/ded/download27d.xhtml"
         Try
-            objresp = ObjM.GetWebResponse(sReferrer, sURL, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
+            objresp = ObjM.GetWebResponse(sURL, sReferrer, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
             "image/pjpeg, application/x-shockwave-flash, " & _
             "application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
             "text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, _
@@ -177,7 +177,7 @@ Partial Class Req27D
         ' "deducteeDetails" in the reply means the bulk search form was accepted. Otherwise the
         ' reply is shown unchanged in the Else branch below.
         If sResult.Contains("deducteeDetails") Then
-            VS1 = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
+            sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
 
             sPostString = String.Empty
             sPostString = sPostString & "hiddenName=" & ObjM.GetFieldValue(sResult, "hiddenName", False, False)
@@ -194,12 +194,12 @@ Partial Class Req27D
             sPostString = sPostString & "&displayForm=" & ObjM.GetFieldValue(sResult, "displayForm", False, False)
             sPostString = sPostString & "&j_id2143335333_643da170=Submit"
             sPostString = sPostString & "&deducteeDetails_SUBMIT=1"
-            sPostString = sPostString & "&javax.faces.ViewState=" & VS1
+            sPostString = sPostString & "&javax.faces.ViewState=" & sViewState
 
-            sURL = sReferrer
-            sReferrer = "https://www.tdscpc.gov.in/app/ded/form27ddetls.xhtml"
+            sReferrer = sURL
+            sURL = "https://www.tdscpc.gov.in/app/ded/form27ddetls.xhtml"
             Try
-                objresp = ObjM.GetWebResponse(sReferrer, sURL, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
+                objresp = ObjM.GetWebResponse(sURL, sReferrer, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
                     "image/pjpeg, application/x-shockwave-flash, " & _
                     "application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
                     "text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, _
@@ -218,7 +218,7 @@ Partial Class Req27D
             ' afterwards holds the page that the KYC post reads its view state, tan and dedCount
             ' from.
             If sResult.Contains("id=""kycformdsc""") Then
-                VS1 = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
+                sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
 
                 sPostString = String.Empty
 
@@ -231,13 +231,13 @@ Partial Class Req27D
                 sPostString = sPostString & "&search2=on"
                 sPostString = sPostString & "&kycFinYear=&kycFormType=&kycQrtr="
                 sPostString = sPostString & "&kycformdsc_SUBMIT=1&kycformdsc%3A_idcl=nxtSrcn"
-                sPostString = sPostString & "&javax.faces.ViewState=" & VS1
+                sPostString = sPostString & "&javax.faces.ViewState=" & sViewState
 
-                sURL = sReferrer
-                sReferrer = "https://www.tdscpc.gov.in/app/ded/kyc3formdsc.xhtml"
+                sReferrer = sURL
+                sURL = "https://www.tdscpc.gov.in/app/ded/kyc3formdsc.xhtml"
 
                 Try
-                    objresp = ObjM.GetWebResponse(sReferrer, sURL, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
+                    objresp = ObjM.GetWebResponse(sURL, sReferrer, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
                         "image/pjpeg, application/x-shockwave-flash, " & _
                         "application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
                         "text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, _
@@ -253,7 +253,7 @@ Partial Class Req27D
                 End Try
             End If
 
-            VS1 = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
+            sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
             ' The TAN is read from the portal page, not from session, so it always matches the
             ' signed-in deductor.
             TanVal = ObjM.GetFieldValue(sResult, "tan", False, False)
@@ -290,13 +290,13 @@ Partial Class Req27D
             sPostString = sPostString & "&amt3=" & SAmt3.Trim()
             sPostString = sPostString & "&clickKYC=Proceed"
             sPostString = sPostString & "&dedkyc_SUBMIT=1"
-            sPostString = sPostString & "&javax.faces.ViewState=" & VS1
+            sPostString = sPostString & "&javax.faces.ViewState=" & sViewState
 
-            sURL = sReferrer
-            sReferrer = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml"
+            sReferrer = sURL
+            sURL = "https://www.tdscpc.gov.in/app/ded/kyc3form.xhtml"
 
             Try
-                sResult = ObjM.GetWebResponseString(sReferrer, sURL, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
+                sResult = ObjM.GetWebResponseString(sURL, sReferrer, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
                    "image/pjpeg, application/x-shockwave-flash, " & _
                    "application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
                    "text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, _
@@ -316,22 +316,22 @@ Partial Class Req27D
                 spnInfo.InnerText = ""
                 Exit Sub
             End If
-            VS1 = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
+            sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", False, True)
             ' The authcode issued on the confirmation page is posted back unchanged in the final
             ' request.
-            VS2 = ObjM.GetFieldValue(sResult, "authcode", False, False)
+            sAuthCode = ObjM.GetFieldValue(sResult, "authcode", False, False)
 
             sPostString = String.Empty
 
-            sPostString = sPostString & "authcode=" & VS2.Trim()
+            sPostString = sPostString & "authcode=" & sAuthCode.Trim()
             sPostString = sPostString & "&redirect=Proceed with Transaction"
             sPostString = sPostString & "&dedkyc_SUBMIT=1"
-            sPostString = sPostString & "&javax.faces.ViewState=" & VS1
+            sPostString = sPostString & "&javax.faces.ViewState=" & sViewState
 
-            sURL = sReferrer
-            sReferrer = "https://www.tdscpc.gov.in/app/ded/kyc3confirm.xhtml"
+            sReferrer = sURL
+            sURL = "https://www.tdscpc.gov.in/app/ded/kyc3confirm.xhtml"
             Try
-                objresp = ObjM.GetWebResponse(sReferrer, sURL, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
+                objresp = ObjM.GetWebResponse(sURL, sReferrer, "POST", "image/gif, image/jpeg, image/pjpeg, " & _
                 "image/pjpeg, application/x-shockwave-flash, " & _
                 "application/xaml+xml, application/x-ms-xbap, application/x-ms-application," & _
                 "text/html,application/xhtml+xml,application/xml,text/css,q=0.9, */*", ccCookie, _
