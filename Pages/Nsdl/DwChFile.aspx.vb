@@ -44,7 +44,7 @@ Public Class DwChFile
         End If
     End Sub
 
-    Private Function Checklogin(ByVal a1 As String, ByVal a2 As String, ByVal a3 As String) As String
+    Private Function Checklogin(ByVal sTan As String, ByVal sFromDate As String, ByVal sToDate As String) As String
 
         Try
             Dim request As HttpWebRequest = CType(WebRequest.Create("https://www.tin-nsdl.com"), HttpWebRequest)
@@ -57,7 +57,7 @@ Public Class DwChFile
         End Try
 
         ' Each date is ddMMyyyy, so at least eight characters.
-        If a1 <> "" And Len(a2) >= 8 And Len(a3) >= 8 Then
+        If sTan <> "" And Len(sFromDate) >= 8 And Len(sToDate) >= 8 Then
             Return "OK"
         Else
             Return "Some Information Missing. Please make sure you have entered Correct Information "
@@ -70,22 +70,22 @@ Public Class DwChFile
         Dim FileName As String = Nothing
         Dim SaveTo As String = Nothing
 
-        Dim ResStr As HttpWebResponse = Nothing
+        Dim objResp As HttpWebResponse = Nothing
 
         System.Net.ServicePointManager.Expect100Continue = False
 
-        Dim response As String
+        Dim sCheckResult As String
 
-        Dim webStuff1 As String
-        response = Checklogin(hdnA1.Value, hdnA2.Value, hdnA3.Value)
+        Dim sPageHtml As String
+        sCheckResult = Checklogin(hdnA1.Value, hdnA2.Value, hdnA3.Value)
 
-        If response <> "OK" Then
-            spnInfo.InnerText = response
+        If sCheckResult <> "OK" Then
+            spnInfo.InnerText = sCheckResult
             Exit Sub
         End If
 
         Try
-            webStuff1 = ObjM.GetWebResponseString("https://tin.tin.nsdl.com/oltas/index.html", Nothing, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml, */*", ccCookie, Nothing, Nothing)
+            sPageHtml = ObjM.GetWebResponseString("https://tin.tin.nsdl.com/oltas/index.html", Nothing, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml, */*", ccCookie, Nothing, Nothing)
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
@@ -98,7 +98,7 @@ Public Class DwChFile
         sPostString = sPostString + "&submit=+++++TAN+Based+View++++++"
 
         Try
-            webStuff1 = ObjM.GetWebResponseString("https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "https://tin.tin.nsdl.com/oltas/index.html", "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, text/css, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+            sPageHtml = ObjM.GetWebResponseString("https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "https://tin.tin.nsdl.com/oltas/index.html", "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, text/css, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
         Catch
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
@@ -123,9 +123,9 @@ Public Class DwChFile
         sPostString = sPostString + "&appUser=T"
 
         Try
-            ResStr = ObjM.GetWebResponse("https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
+            objResp = ObjM.GetWebResponse("https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "https://tin.tin.nsdl.com/oltas/servlet/TanSearch", "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString)
 
-            FileName = getFileName(ResStr.Headers.ToString)
+            FileName = getFileName(objResp.Headers.ToString)
 
             Dim DirPath As String = Server.MapPath("~/CSI-Downloads/")
 
@@ -137,7 +137,7 @@ Public Class DwChFile
             If Not Path.GetFullPath(SaveTo).StartsWith(Path.GetFullPath(DirPath), StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileName(SaveTo) = ".." Then
                 Throw New IOException("Invalid file name.")
             End If
-            Dim MyStream As Stream : MyStream = ResStr.GetResponseStream() : Dim ByteBuffer As Byte()
+            Dim MyStream As Stream : MyStream = objResp.GetResponseStream() : Dim ByteBuffer As Byte()
             ByteBuffer = New [Byte](99999) {} : Dim BytesLength As Integer : BytesLength = ByteBuffer.Length
             Dim TotalTransferdBytes As Integer : TotalTransferdBytes = 0 : Dim TransferdBytes As Integer : TransferdBytes = 0 : While BytesLength > 0
                 TransferdBytes = MyStream.Read(ByteBuffer, TotalTransferdBytes, BytesLength)
@@ -154,7 +154,7 @@ Public Class DwChFile
             MyStream.Close()
 
         Catch
-            If ResStr IsNot Nothing Then ResStr.Close()
+            If objResp IsNot Nothing Then objResp.Close()
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             spnInfo.InnerText = ""
             Exit Sub

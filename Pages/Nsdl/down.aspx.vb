@@ -39,7 +39,7 @@ Partial Class down
         End If
 
     End Sub
-    Private Sub Checklogin(ByVal a1 As String, ByVal a2 As String, ByVal a3 As String, ByVal a4 As String, ByVal a5 As String, ByVal a6 As String)
+    Private Sub Checklogin(ByVal UsrId As String, ByVal Pwd As String, ByVal Tan As String, ByVal Rno As String, ByVal Rtype As String, ByVal Fno As String)
         Try
             Dim objRequest As HttpWebRequest = WebRequest.Create("https://www.tin-nsdl.com")
             objRequest.Timeout = 30000
@@ -50,8 +50,8 @@ Partial Class down
             ShowOutput("<center><b><span class=""clsRed"">You are not Connected to Internet.Please check your Internet Connection to use Online Activities...</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             Exit Sub
         End Try
-        If (Not a1 Is Nothing And Not a2 Is Nothing And Not a3 Is Nothing And Not a4 Is Nothing And Not a5 Is Nothing And Not a6 Is Nothing) Then
-            Download(a1, a2, a3, a4, a5, a6)
+        If (Not UsrId Is Nothing And Not Pwd Is Nothing And Not Tan Is Nothing And Not Rno Is Nothing And Not Rtype Is Nothing And Not Fno Is Nothing) Then
+            Download(UsrId, Pwd, Tan, Rno, Rtype, Fno)
         Else
             ShowOutput("<center><b><span class=""clsRed"">Invalid Use Of Url.</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
         End If
@@ -62,7 +62,7 @@ Partial Class down
         Dim sPostURL As String = Nothing
         Dim sUrl As String = Nothing
         Dim Rurl As String = Nothing
-        Dim sRef As String = Nothing
+        Dim sCookieHeader As String = Nothing
         Dim sCookie As String = Nothing
         Dim sCookie1 As String = Nothing
         Dim sCookie2 As String = Nothing
@@ -109,22 +109,22 @@ Partial Class down
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
             Return
         End Try
-        sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
-        id = ObjM.getcode(sHtml)
+        sCookieHeader = sCookie & ";" & sCookie1 & ";" & sCookie2
+        id = ObjM.getSessionId(sHtml)
         Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
         Try
-            objResp1 = ObjM.GetWebResponse1(Rurl, sPostURL, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sRef, Nothing, Nothing)
+            objResp1 = ObjM.GetWebResponseWithCookieHeader(Rurl, sPostURL, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sCookieHeader, Nothing, Nothing)
             sCookie = (objResp1.Headers("Set-Cookie")).ToString()
             sHtml = New StreamReader(objResp1.GetResponseStream()).ReadToEnd()
             objResp1.Close()
-            sRef = sCookie & ";" & sCookie1 & ";" & sCookie2
-            id = ObjM.getcode(sHtml)
+            sCookieHeader = sCookie & ";" & sCookie1 & ";" & sCookie2
+            id = ObjM.getSessionId(sHtml)
         Catch
             sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
             Rurl = sPostURL
             If objResp1 IsNot Nothing Then objResp1.Close()
             Try
-                objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+                objResp1 = ObjM.GetWebResponseWithCookieHeader(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sCookieHeader, Nothing, Nothing)
                 objResp1.Close()
             Catch
             End Try
@@ -134,7 +134,7 @@ Partial Class down
         sUrl = "https://onlineservices.tin.nsdl.com/TIN/reqDownloadFile.do?ID=" & id & "&reqNo=" & Rno.Trim() & "&reqType=" & Rtype.Trim() & "&form16SeqNo=" & Fno.Trim()
         Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
         Try
-            objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sRef, Nothing, Nothing)
+            objResp1 = ObjM.GetWebResponseWithCookieHeader(sUrl, Rurl, "GET", "text/html,application/xhtml+xml,application/xml,text/css,*/*", sCookieHeader, Nothing, Nothing)
             sFileName = getFileName(objResp1.Headers.ToString())
 
             strDownloadPath = Server.MapPath("~/TDS-Downloads/")
@@ -169,7 +169,7 @@ Partial Class down
             Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
             If objResp1 IsNot Nothing Then objResp1.Close()
             Try
-                objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+                objResp1 = ObjM.GetWebResponseWithCookieHeader(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sCookieHeader, Nothing, Nothing)
                 objResp1.Close()
             Catch
             End Try
@@ -180,7 +180,7 @@ Partial Class down
 
         sUrl = "https://onlineservices.tin.nsdl.com/TIN/Log-Off.do?ID=" & id
         Rurl = "https://onlineservices.tin.nsdl.com/TIN/requestsAll.do?ID=" & id & "&getName=ByRequestNoAll"
-        objResp1 = ObjM.GetWebResponse1(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sRef, Nothing, Nothing)
+        objResp1 = ObjM.GetWebResponseWithCookieHeader(sUrl, Rurl, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", sCookieHeader, Nothing, Nothing)
         objResp1.Close()
         ShowOutput("<center><span class=""clsRed"">Download Complete..<br /><br />Your Downloaded File Path -->>  <b>" & strDownloadPath & "</b></span><br /><br /><center><input type=""button"" value=""Go Back"" onClick=""history.back();"" /></center>")
 
