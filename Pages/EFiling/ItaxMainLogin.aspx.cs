@@ -169,14 +169,14 @@ public partial class ItaxMainLogin : System.Web.UI.Page
                             return;
                         }
 
-                        System.IO.FileInfo File_Xml_F = new System.IO.FileInfo(sFP);
-                        if (!File_Xml_F.Exists)
+                        System.IO.FileInfo xmlFile = new System.IO.FileInfo(sFP);
+                        if (!xmlFile.Exists)
                         {
                             ShowOutput("<center><b><span class=\"clsRed\">Xml File Not Exists ....</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                             return;
                         }
 
-                        if (File_Xml_F.Extension.ToUpper() != ".XML")
+                        if (xmlFile.Extension.ToUpper() != ".XML")
                         {
                             ShowOutput("<center><b><span class=\"clsRed\">Invalid File .....</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                             return;
@@ -319,11 +319,11 @@ public partial class ItaxMainLogin : System.Web.UI.Page
     }
     protected void btnLoad_Click(object sender, EventArgs e)
     {
-        string sResponse = null, RequestId = null, loginPostUrl = null, strReferer = null, sErr = null, siLogin_JSP = null;
+        string sResponse = null, RequestId = null, loginPostUrl = null, strReferer = null, sErr = null, sLoginJsp = null;
         string sUID = null, sPWD = null, sDOB = null, sMemNo = null, sFornName = null, sAssYr = null, sAckNo = null, sFP = null;
-        string sM1 = null;
+        string sOtherDetails = null;
         string ImagePath = Server.MapPath("~/IMG/");
-        string sNgetrs = null;
+        string sNextPage = null;
         string sCode = null, sSCode = null;
         double res = 0;
 
@@ -343,28 +343,28 @@ public partial class ItaxMainLogin : System.Web.UI.Page
             {
                 if (hdnTType.Value == "AddCA" || hdnTType.Value == "CALoginList" || hdnTType.Value == "DisCA" || hdnTType.Value == "CAList" || hdnTType.Value == "ReqList" || hdnTType.Value == "TDSUpl")
                 {
-                    sNgetrs = "";
+                    sNextPage = "";
                     loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html";
                 }
                 else if (hdnTType.Value == "ITRV")
                 {
-                    sNgetrs = "myReturn";
-                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNgetrs.Trim();
+                    sNextPage = "myReturn";
+                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNextPage.Trim();
                 }
                 else if (hdnTType.Value == "26AS")
                 {
-                    sNgetrs = "taxCred";
-                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNgetrs.Trim();
+                    sNextPage = "taxCred";
+                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNextPage.Trim();
                 }
                 else if (hdnTType.Value == "eFile" || hdnTType.Value == "eFile_Com")
                 {
-                    sNgetrs = "efile";
-                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNgetrs.Trim();
+                    sNextPage = "efile";
+                    loginPostUrl = "https://incometaxindiaefiling.gov.in/e-Filing/UserLogin/LoginHome.html?nextPage=" + sNextPage.Trim();
                 }
 
                 strReferer = "https://incometaxindiaefiling.gov.in";
                 sResponse = ObjM.GetWebResponseString(loginPostUrl, strReferer, "GET", "text/html,application/xhtml+xml,application/xml;q=0.9,*/*;q=0.8", ccCookie, null, null);
-                siLogin_JSP = ObjM.getposturl(sResponse);
+                sLoginJsp = ObjM.getposturl(sResponse);
                 RequestId = ObjM.GetFieldValue(sResponse, "Login_requestId", false, true);
 
             }
@@ -402,20 +402,20 @@ public partial class ItaxMainLogin : System.Web.UI.Page
 
             Session["referURL"] = strReferer.Trim();
             Session["Reqid"] = RequestId.Trim();
-            Session["m1"] = siLogin_JSP;
-            Session["nxtpage"] = sNgetrs;
+            Session["m1"] = sLoginJsp;
+            Session["nxtpage"] = sNextPage;
         }
         else
         {
             if (hdn1.Value == "2") //Refresh  
             {
                 strReferer = Session["referURL"].ToString();
-                CookieContainer cccc = (CookieContainer)Session["Cc"];
+                CookieContainer ccSession = (CookieContainer)Session["Cc"];
 
                 Session["Cc"] = null;
-                Session["Cc"] = cccc;
+                Session["Cc"] = ccSession;
 
-                sErr = ObjM.setCapcha(strReferer, cccc, ImagePath);
+                sErr = ObjM.setCapcha(strReferer, ccSession, ImagePath);
                 if (sErr != "OK")
                 {
                     ShowOutput("<center><b><span class=\"clsRed\">" + sErr + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
@@ -434,8 +434,8 @@ public partial class ItaxMainLogin : System.Web.UI.Page
                 sAssYr = Session["AssYr"].ToString();
                 strReferer = Session["referURL"].ToString();
                 RequestId = Session["Reqid"].ToString();
-                siLogin_JSP = Session["m1"].ToString();
-                sNgetrs = Session["nxtpage"].ToString();
+                sLoginJsp = Session["m1"].ToString();
+                sNextPage = Session["nxtpage"].ToString();
 
                 if (hdnTType.Value == "AddCA" || hdnTType.Value == "DisCA")
                 {
@@ -461,12 +461,12 @@ public partial class ItaxMainLogin : System.Web.UI.Page
 
                     if (hdnTType.Value == "eFile" || hdnTType.Value == "TDSUpl")
                     {
-                        sM1 = Session["EfileOtherDetails"].ToString();
+                        sOtherDetails = Session["EfileOtherDetails"].ToString();
                         Session.Remove("EfileOtherDetails");
                     }
                     else if (hdnTType.Value == "eFile_Com")
                     {
-                        sM1 = Session["Efile_Com_OtherDetails"].ToString();
+                        sOtherDetails = Session["Efile_Com_OtherDetails"].ToString();
                         Session.Remove("Efile_Com_OtherDetails");
                     }
                 }
@@ -489,12 +489,12 @@ public partial class ItaxMainLogin : System.Web.UI.Page
 
             if (Session["Cc"] != null)
             {
-                CookieContainer cccc = (CookieContainer)Session["Cc"];
+                CookieContainer ccSession = (CookieContainer)Session["Cc"];
                 Session.Remove("Cc");
 
                 try
                 {
-                    sResponse = ObjM.ITaxLogin(strReferer, cccc, RequestId, sNgetrs, sUID.Trim(), sPWD.Trim(), sDOB.Trim(), sAssYr.Trim(), hdn1.Value, siLogin_JSP, hdnTType.Value);
+                    sResponse = ObjM.ITaxLogin(strReferer, ccSession, RequestId, sNextPage, sUID.Trim(), sPWD.Trim(), sDOB.Trim(), sAssYr.Trim(), hdn1.Value, sLoginJsp, hdnTType.Value);
 
                     if (sResponse.Contains("Error:"))
                     {
@@ -535,17 +535,17 @@ public partial class ItaxMainLogin : System.Web.UI.Page
                         Session["FP"] = sFP.Trim();
                         Session["DOB"] = sDOB.Trim();
                         Session["Code"] = sCode.Trim();
-                        Session["EfileOtherDetails"] = sM1.Trim();
+                        Session["EfileOtherDetails"] = sOtherDetails.Trim();
                     }
                     else if (hdnTType.Value == "eFile_Com")
                     {
                         Session["FP"] = sFP.Trim();
                         Session["Code"] = sCode.Trim();
-                        Session["Efile_Com_OtherDetails"] = sM1.Trim();
+                        Session["Efile_Com_OtherDetails"] = sOtherDetails.Trim();
                     }
 
                     Session["referURL"] = strReferer.Trim();
-                    Session["Cc"] = cccc;
+                    Session["Cc"] = ccSession;
 
                 }
                 catch (System.Exception ex)
@@ -646,38 +646,38 @@ public partial class ItaxMainLogin : System.Web.UI.Page
         dvResult.InnerHtml = sOutput;
     }
 
-    private string FileCheck(string FP, string FType, string TType)
+    private string FileCheck(string FP, string FType, string FLabel)
     {
         string sFileError = "OK";
 
-        System.IO.FileInfo File_F = new System.IO.FileInfo(FP);
-        if (!File_F.Exists)
+        System.IO.FileInfo file = new System.IO.FileInfo(FP);
+        if (!file.Exists)
         {
-            ShowOutput("<center><b><span class=\"clsRed\">" + TType + " File Not Exists !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
+            ShowOutput("<center><b><span class=\"clsRed\">" + FLabel + " File Not Exists !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
             sFileError = "Error";
         }
 
         if (FType == "XML")
         {
-            if (File_F.Extension.ToUpper() != ".XML")
+            if (file.Extension.ToUpper() != ".XML")
             {
-                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + TType + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
+                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + FLabel + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                 sFileError = "Error";
             }
         }
         else if (FType == "ZIP")
         {
-            if (File_F.Extension.ToUpper() != ".ZIP")
+            if (file.Extension.ToUpper() != ".ZIP")
             {
-                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + TType + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
+                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + FLabel + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                 sFileError = "Error";
             }
         }
         else
         {
-            if (File_F.Extension.ToUpper() != ".PDF")
+            if (file.Extension.ToUpper() != ".PDF")
             {
-                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + TType + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
+                ShowOutput("<center><b><span class=\"clsRed\">Invalid " + FLabel + " File !</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                 sFileError = "Error";
             }
         }

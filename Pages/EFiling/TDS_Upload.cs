@@ -144,14 +144,14 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
 
                 if (hdnCode.Value.Length > 4)
                 {
-                    string[] sMyStringOtherD;
+                    string[] sDetailParts;
                     // EfileOtherDetails must hold at least three '~'-separated parts: form type,
                     // quarter and DSC PAN. With fewer parts the indexing below throws.
-                    sMyStringOtherD = System.Text.RegularExpressions.Regex.Split(sOtherDetails, "~");
+                    sDetailParts = System.Text.RegularExpressions.Regex.Split(sOtherDetails, "~");
 
-                    hdnFType.Value = sMyStringOtherD[0].Trim();
-                    hdnQtr.Value = sMyStringOtherD[1].Trim();
-                    hdnDscPan.Value = sMyStringOtherD[2].Trim();
+                    hdnFType.Value = sDetailParts[0].Trim();
+                    hdnQtr.Value = sDetailParts[1].Trim();
+                    hdnDscPan.Value = sDetailParts[2].Trim();
 
                     #region POST DATA
                     int myAY = Convert.ToInt32(hdnAY.Value.Trim());
@@ -248,7 +248,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
     {
         string myContents = "";
         string uploadUrl = null;
-        string reqUrl = null;
+        string refererPage = null;
         string transId = null;
         string fullPathFileName = null;
         string stmt = "";
@@ -271,10 +271,10 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
         {
             System.Net.CookieContainer ccCookie = (System.Net.CookieContainer)Session["Cc"];
             fullPathFileName = Session["FP"].ToString();
-            reqUrl = Session["referURL"].ToString();
+            refererPage = Session["referURL"].ToString();
 
             System.IO.FileInfo myFileInfo = new System.IO.FileInfo(fullPathFileName);
-            string outputfile = myFileInfo.Name;
+            string fileName = myFileInfo.Name;
 
             // The values are removed before uploading, so a second submit of the same page reports
             // session expiry instead of uploading twice.
@@ -314,7 +314,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
                     + hdnEncKey.Value.Trim() + "##@##"
                     + hdnCerChain.Value.Trim();
              
-                myResponse = ObjM.GetWebResponseTDSFileUpload(uploadUrl, reqUrl, "POST", "text/html,application/xhtml+xml,application/xml;q=0.9,*/*;q=0.8", ccCookie, otherDetails, fullPathFileName, outputfile, transId, stmt);
+                myResponse = ObjM.GetWebResponseTDSFileUpload(uploadUrl, refererPage, "POST", "text/html,application/xhtml+xml,application/xml;q=0.9,*/*;q=0.8", ccCookie, otherDetails, fullPathFileName, fileName, transId, stmt);
                 myContents = new System.IO.StreamReader(myResponse.GetResponseStream()).ReadToEnd();
                 myResponse.Close();
 
