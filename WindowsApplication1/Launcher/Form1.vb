@@ -41,7 +41,7 @@ Public Class Form1
         TempText = Replace(TempText, "Percentage", "%2525")
         TempText = Replace(TempText, "MDASPACE", " ")
         TempText = Replace(TempText, "#", "&")
-        webPath = "" & rootUrl & "/" & TempText
+        webPath = rootUrl & "/" & TempText
 
         myProcess.EnableRaisingEvents = True
 
@@ -90,7 +90,6 @@ Public Class Form1
         TempText = Replace(TempText, "Percentage", "%2525")
         TempText = Replace(TempText, "MDASPACE", " ")
         TempText = Replace(TempText, "#", "&")
-        Dim webPath As String = Application.StartupPath & "\eReturn\Online\" & TempText
         Dim fi As New System.IO.FileInfo(Application.StartupPath & "\ereturn\Temp.bat")
         ' CreateNew throws if the file exists, so any old batch file is removed first.
         If fi.Exists Then
@@ -99,7 +98,6 @@ Public Class Form1
         FileStream = New System.IO.FileStream(Application.StartupPath & "\ereturn\Temp.bat", IO.FileMode.CreateNew)
         Dim objWriter As System.IO.StreamWriter
         objWriter = New System.IO.StreamWriter(FileStream)
-        Dim batchline As String = ""
         objWriter.WriteLine(echoOffLine)
         objWriter.WriteLine(setPathLine)
         objWriter.WriteLine(iisExpressLine)
@@ -107,11 +105,11 @@ Public Class Form1
         objWriter.WriteLine("Pause")
         objWriter.Close()
         FileStream.Close()
-        Dim myProcess2 As Process = System.Diagnostics.Process.Start(Application.StartupPath & "\ereturn\Temp.bat")
+        System.Diagnostics.Process.Start(Application.StartupPath & "\ereturn\Temp.bat")
         ' The port must match the /port value in the batch file. The browser is started without
         ' waiting for IIS Express to listen.
         Dim pageUrl As String = "http://localhost:8084/" & TempText
-        Dim myProcess As Process = System.Diagnostics.Process.Start(pageUrl)
+        System.Diagnostics.Process.Start(pageUrl)
         If My.Application.CommandLineArgs(1) = "JALRIVIA-TDS/TCS Downloads" Then
             wait(30000)
         Else

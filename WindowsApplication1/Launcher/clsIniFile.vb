@@ -44,7 +44,6 @@ Public Class clsIniFile
         Dim objIniFile As System.IO.FileInfo = New System.IO.FileInfo(strFile)
         Dim objStream As System.IO.FileStream
         Dim objReader As System.IO.StreamReader
-        Dim strValue As String = ""
         Dim Parts() As String = {}
         Dim strLine As String
 
@@ -106,7 +105,7 @@ Public Class clsIniFile
         Dim strTmp As String
 
         ' Create string of nulls.
-        strTmp = Space(4096)
+        strTmp = Space(BufferSize)
         ' Save number of characters returned.
         lngLength = GetPrivateProfileSection(strSection, strTmp, BufferSize, strIniFile)
         ' Remove nulls, convert to array, store in return variable.
@@ -122,7 +121,7 @@ Public Class clsIniFile
         Dim strTmp As String
 
         ' Create string with enough nulls to store return data.
-        strTmp = Space(4096)
+        strTmp = Space(BufferSize)
         ' Save number of characters returned.
         lngLength = GetPrivateProfileString(strSection, vbNullString, vbNullString, strTmp, BufferSize, strIniFile)
         ' Remove nulls, convert to array, store in return var.
