@@ -39,13 +39,6 @@ Public Class Form1
         ' Must be set before Navigate so that the first DocumentCompleted runs the click stage.
         FirstRun = True
         Dim objIE As SHDocVw.InternetExplorerClass = New SHDocVw.InternetExplorerClass
-        Dim o As SHDocVw.IWebBrowserApp
-
-        o = objIE
-
-        Dim o2 As SHDocVw.IWebBrowserApp
-
-        o2 = objIE
         objIE.Quit()
 
         Dim sNavUrl As String = "https://onlineservices.tin.nsdl.com/etaxnew/tdsnontds.jsp"
@@ -62,7 +55,7 @@ Public Class Form1
         ' SecondRun is still set, so the next loaded page gets filled anyway.
         On Error Resume Next
         Dim document As HtmlDocument
-        'Selecting 28-Prime
+        'Selecting challan 281
         If FirstRun Then
             FirstRun = False
             SecondRun = True
@@ -72,7 +65,6 @@ Public Class Form1
 
         ElseIf SecondRun Then
             SecondRun = False
-            document = WB1.Document
             ' Must run before the path is built, since it sets GLDrive.
             Call GetGlDrive()
             Dim INI As New clsIniFile

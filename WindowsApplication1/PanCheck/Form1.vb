@@ -42,15 +42,12 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Rect As System.Drawing.Rectangle = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea
         Me.Left = 0
         GetGlDrive()
 
         ' Must be set before Navigate so the first completed document takes the click branch.
         FirstRun = True
         Dim ie As New SHDocVw.InternetExplorerClass
-        Dim IE1 As SHDocVw.IWebBrowserApp = ie
-        Dim IE2 As SHDocVw.IWebBrowserApp = ie
         ie.Quit()
         Dim url As String = "https://onlineservices.tin.nsdl.com/etaxnew/tdsnontds.jsp"
         WB1.Navigate(url)
@@ -69,7 +66,6 @@ Public Class Form1
 
         ElseIf SecondRun Then
             SecondRun = False
-            Dim WD As HtmlDocument = WB1.Document
             GetGlDrive()
             ' GetValue reopens and rescans the file on every call, once per field for each input
             ' element.
@@ -140,7 +136,6 @@ Public Class Form1
             Next selectElement
 
         Else
-            Dim WD As HtmlDocument = WB1.Document
             ' Hidden on the result page, so only the message boxes show the outcome.
             WB1.Visible = False
             Dim rows As HtmlElementCollection = _

@@ -49,7 +49,7 @@ Public Class Form2
         If fi.Exists = True Then     ' False means file not found
             Kill(strBatFile)
         End If
-10:     Dim fsBat As New System.IO.FileStream(strBatFile, System.IO.FileMode.CreateNew)
+        Dim fsBat As New System.IO.FileStream(strBatFile, System.IO.FileMode.CreateNew)
         Dim strOPFile As String
         strOPFile = Application.StartupPath & "\a.txt"
         Dim fiResult As New IO.FileInfo(strOPFile)
@@ -71,10 +71,11 @@ Public Class Form2
         Me.Show()
         'get the status from the txt file
 
-        On Error GoTo 30
-20:     If fiResult.Exists = True Then
+        On Error GoTo Retry
+CheckResult:
+        If fiResult.Exists = True Then
             ' The result is read from a copy. If a.txt is still held by the Java client, the copy
-            ' or open fails, and On Error jumps to 30 to retry.
+            ' or open fails, and On Error jumps to Retry.
             FileCopy(Application.StartupPath & "\" & "a.txt", Application.StartupPath & "\" & "b.txt")
             Dim fsResult As New System.IO.FileStream(Replace(strOPFile, "a.txt", "b.txt"), IO.FileMode.Open)
             Dim srResult As New IO.StreamReader(fsResult)
@@ -88,12 +89,13 @@ Public Class Form2
             Else
                 fsResult.Close()
                 Kill(Application.StartupPath & "\b.txt")
-                GoTo 30
+                GoTo Retry
             End If
             Exit Sub
         End If
-30:     fiResult = Nothing
-        ' Ends the handling of an error, so a later one jumps to 30 again; then the form's messages
+Retry:
+        fiResult = Nothing
+        ' Ends the handling of an error, so a later one jumps to Retry again; then the form's messages
         ' are handled and the check pauses before it repeats.
         On Error GoTo -1
         Application.DoEvents()
@@ -101,7 +103,7 @@ Public Class Form2
         ' A fresh FileInfo is needed because FileInfo caches Exists, so the old instance would
         ' never see a.txt appear.
         fiResult = New IO.FileInfo(strOPFile)
-        GoTo 20
+        GoTo CheckResult
     End Sub
 
     Private Sub ButEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButEnd.Click

@@ -61,8 +61,6 @@ Public Class clsIniFile
     Public Function GetValue(ByVal strSection As String, ByVal _
       strKey As String)
 
-        Dim strTemp As String = ""
-
         ' Check for the existence of the file'
         Dim bolFound As Boolean = False
         Dim strPath As String = strIniFile
@@ -145,7 +143,7 @@ Public Class clsIniFile
         Dim lngReturn As Long = 0
         ' The buffer length must match the BufferSize passed to the API; Left keeps only the
         ' characters the API reports, dropping the space padding.
-        Dim strTemp As String = Space(4096)
+        Dim strTemp As String = Space(BufferSize)
 
         ' Determine the results'
         lngReturn = GetPrivateProfileSection(strSection, _
@@ -160,7 +158,7 @@ Public Class clsIniFile
     Public Function GetSectionKeys(ByVal strSection As String)
 
         Dim lngReturn As Long = 0
-        Dim strTemp As String = Space(4096)
+        Dim strTemp As String = Space(BufferSize)
         ' A Nothing key makes the API return every key name in the section, each ended by a null
         ' character.
         Dim strKey As String = Nothing

@@ -45,7 +45,6 @@ Public Class Form1
         Dim objFs As FileStream
         Dim objF1 As FileInfo
         Dim objSr As StreamReader
-        Dim strLine As String
 
         strfilePath = Application.StartupPath
         If Strings.Right(strfilePath, 1) <> "\" Then
@@ -59,8 +58,7 @@ Public Class Form1
             objSr = New StreamReader(objFs)
             'Loop til end of file
             Do While objSr.Peek() > -1
-                strLine = objSr.ReadLine
-                GLDrive = strLine
+                GLDrive = objSr.ReadLine
             Loop
             objSr.Close()
         Else
@@ -121,7 +119,6 @@ Public Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim IEList As HtmlElementCollection = WB1.Document.GetElementsByTagName("select")
         Dim InputList As HtmlElementCollection = WB1.Document.GetElementsByTagName("input")
         For Each curElement As HtmlElement In InputList
             If curElement.GetAttribute("id") = "captcha" Then
@@ -221,8 +218,6 @@ Public Class Form1
         If FirstRun = True Then
             FirstRun = False
             SecondRun = True
-            Dim x As HtmlDocument
-            x = WB1.Document
             Dim loginField As HtmlElement = WB1.Document.GetElementById("userId")
             loginField.SetAttribute("value", TempUID)
             ' Only the user ID raises onchange. The password and TAN are set without it.
@@ -292,8 +287,6 @@ Public Class Form1
                         If curElement.GetAttribute("id").Equals("amt3") Then
                             curElement.SetAttribute("value", TempAmt3)
                         End If
-
-                        Dim yo As String = curElement.GetAttribute("id").ToString
 
                     Next
 

@@ -1,12 +1,7 @@
 ' Stand-in for Internet Explorer's automation objects (COM, not on this machine): the tools
 ' create one beside their own WebBrowser control and only quit it; no browser process is started.
 Namespace SHDocVw
-    Public Interface IWebBrowserApp
-    End Interface
-
     Public Class InternetExplorerClass
-        Implements IWebBrowserApp
-
         ''' <summary>Ends the browser process of this object.</summary>
         Public Sub Quit()
         End Sub
