@@ -120,19 +120,18 @@ Public Class Form1
         Dim TriedAgain As Integer
         TriedAgain = 1
         Service = New TDSCSI.JALRIVIAService
-5:
+Download:
         Reply = Service.JALRIVIAGet26AS(UserID, Replace(PWD, "&", "%26"), DOB, AssYear, "MDA  Get26AS")
 
         If Reply.Length >= 500 Then GoTo SaveFile
-10:
         ' Only a reply starting with this exact text leads to a retry. Any other short reply goes
         ' to ShortReply.
         If Not Mid(System.Text.Encoding.UTF8.GetString(Reply), 1, Len("Error Occured While Resolving Url")) = "Error Occured While Resolving Url" Then GoTo ShortReply
-        ' TriedAgain allows exactly one repeat of the call at label 5. A second failure leaves the
+        ' TriedAgain allows exactly one repeat of the call at Download. A second failure leaves the
         ' form open with Close and Connect shown.
         If TriedAgain = 1 Then
             TriedAgain = 2
-            GoTo 5
+            GoTo Download
         End If
         Lbl.Text = "Unable to connect www.incometaxindiaefiling.gov.in" & vbCrLf & _
                     "Please try after some time or click on connect button to try connecting through browser.."
@@ -204,8 +203,6 @@ SaveFile:
         Dim FileInf As System.IO.FileInfo
         Dim OutStream As IO.FileStream
         Dim Writer As IO.StreamWriter
-        Dim TriedAgain As Integer
-        TriedAgain = 1
         MsgBox("Press OK to began Downloading File...")
         Service = New TDSCSI.JALRIVIAService
 
@@ -408,8 +405,6 @@ Failed:
         Dim FileInf As System.IO.FileInfo
         Dim OutStream As IO.FileStream
         Dim Writer As IO.StreamWriter
-        Dim TriedAgain As Integer
-        TriedAgain = 1
         Service = New TDSCSI.JALRIVIAService
         Dim RequestText As String
 
@@ -425,7 +420,6 @@ Failed:
 
         ' Drops the final character, so the file must hold at least one character.
         RequestText = Mid(RequestText, 1, Len(RequestText) - 1)
-5:
         Reply = Service.TANBasedViewChallan(TempTAN, TempFrom, TempTo, RequestText, "MDA  TanBasedViewChallanDetails")
 
         ' Writing to TempFile & "a" keeps the input file intact.
@@ -458,11 +452,8 @@ Failed:
         Dim FileInf As System.IO.FileInfo
         Dim OutStream As IO.FileStream
         Dim Writer As IO.StreamWriter
-        Dim TriedAgain As Integer
-        TriedAgain = 1
         Service = New TDSCSI.JALRIVIAService
 
-5:
         Reply = Service.JALRIVIAGetRRNReceipt(TempTAN, TempACK, "MDA  GetRRNRcptNo")
 
         FileInf = New IO.FileInfo(TempFile)
