@@ -237,13 +237,11 @@ Public Class MDATracesLogin
                     Dim arySeparator() As Char = {"$"}
 
                     Dim aryParts As Array
-                    Dim sTag As String
                     Dim sFyr As String
                     Dim sQtr As String
                     Dim sFormType As String
                     Dim sDownType As String
                     aryParts = (hdnPview.Value & "$$$$").Split(arySeparator)
-                    sTag = Trim(aryParts.GetValue(0))
                     sFyr = Trim(aryParts.GetValue(1))
                     sQtr = Trim(aryParts.GetValue(2))
                     sFormType = Trim(aryParts.GetValue(3))

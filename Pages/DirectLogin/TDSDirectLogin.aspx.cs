@@ -85,10 +85,6 @@ public partial class TDSDirectLogin : System.Web.UI.Page
             string[] sArrVal = Session["ArrVal"] as string[];
             Session.RemoveAll();
 
-            string sUserName = sArrVal[0];
-            string sPassword = sArrVal[1];
-            string sTan = sArrVal[2];
-
             double dNumer = Convert.ToDouble(DateTime.Now.ToString("yyyyddHHMM")) * 941.27;
 
             string sNewCodeVal = dNumer.ToString();

@@ -368,7 +368,7 @@ public partial class ItaxMainLogin : System.Web.UI.Page
                 RequestId = ObjM.GetFieldValue(sResponse, "Login_requestId", false, true);
 
             }
-            catch (System.Exception ex)
+            catch (System.Exception)
             {
                 if (Convert.ToInt32(hdnAttempt.Value) <= 5)
                 {
@@ -548,7 +548,7 @@ public partial class ItaxMainLogin : System.Web.UI.Page
                     Session["Cc"] = ccSession;
 
                 }
-                catch (System.Exception ex)
+                catch (System.Exception)
                 {
                     ShowOutput("<center><b><span class=\"clsRed\">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
                     spnInfo.InnerText = "";

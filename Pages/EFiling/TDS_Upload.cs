@@ -129,7 +129,6 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
                 CookieContainer ccCookie = (CookieContainer)Session["Cc"];
                 hdnFPath.Value = Session["FP"].ToString();
                 String refererPage = Session["referURL"].ToString();
-                Session["DOB"].ToString();
 
                 // These session values are taken out once they are read, so a reload or a second
                 // opening of the same link finds them gone and shows "Session Expired".
@@ -308,8 +307,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
             {
                 // The upload payload is TAN, signature, encryption key and certificate chain
                 // joined by "##@##", in that order.
-                stmt = stmt
-                    + hdnTan.Value.Trim() + "##@##"
+                stmt = hdnTan.Value.Trim() + "##@##"
                     + hdnSig.Value.Trim() + "##@##"
                     + hdnEncKey.Value.Trim() + "##@##"
                     + hdnCerChain.Value.Trim();
@@ -344,8 +342,7 @@ public class TDS_Upload : System.Web.UI.Page, System.Web.SessionState.IRequiresS
 
             // The logout call is given the upload URL and the transaction id from the upload
             // response.
-            string strLOGOUTURL = uploadUrl;
-            ObjM.ITaxLogOut(strLOGOUTURL, transId, ccCookie);
+            ObjM.ITaxLogOut(uploadUrl, transId, ccCookie);
         }
         else
         {

@@ -23,9 +23,9 @@ Partial Public Class Req16A
         If Not IsPostBack Then
             ' Init() is registered only when the portal cookies are in the session. Without them
             ' the page stops at the expired message and nothing is sent to the portal.
-            If Session("Cc") Is Nothing = False Then
+            If Session("Cc") IsNot Nothing Then
                 spnInfo.InnerHtml = "Processing Please Wait..............."
-                Page.ClientScript.RegisterStartupScript(Page.[GetType](), "jsstring", "Init();", True)
+                Page.ClientScript.RegisterStartupScript(Page.GetType(), "jsstring", "Init();", True)
             Else
                 spnInfo.InnerHtml = "Session Expired! Please login again.... "
             End If

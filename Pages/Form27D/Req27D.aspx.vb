@@ -37,7 +37,6 @@ Partial Class Req27D
         Dim sViewState As String = Nothing
         Dim sAuthCode As String = Nothing
         Dim TanVal As String = Nothing
-        Dim PanValue As String = Nothing
         ' The connectivity check runs before anything is read from session. Any result other than
         ' "OK" is shown as text, and the portal cookies and challan values stay in session.
         Dim sChkInternet As String = ObjM.ChkInternet()
@@ -371,7 +370,6 @@ Partial Class Req27D
     ''' </summary>
     Private Sub ShowOutput(ByVal sOutput As String)
         dvResult.InnerHtml = sOutput
-        Exit Sub
     End Sub
 
 End Class

@@ -206,7 +206,6 @@ Public Class MDATracesLogin
                     aSeparator(0) = "$"
                     aParts = (hdnPview.Value & "$$$$").Split(aSeparator)
                     'SpDown,Fy,Quarter,FormType,DownloadType
-                    Dim sTag As String = Trim(aParts.GetValue(0))
                     Dim sFy As String = Trim(aParts.GetValue(1))
                     Dim sQtr As String = Trim(aParts.GetValue(2))
                     Dim sFormType As String = Trim(aParts.GetValue(3))
@@ -348,7 +347,7 @@ Public Class MDATracesLogin
             Directory.CreateDirectory(aPath)
         End If
         Dim savePath As String = aPath + aFilename
-        Dim Buffer As [Byte]() = New [Byte](imgSize - 1) {}
+        Dim Buffer As Byte() = New Byte(imgSize - 1) {}
 
         Dim length As Integer = Buffer.Length
         Dim bytesRead As Integer = 0

@@ -51,7 +51,7 @@ Partial Public Class PanVerification
         If System.IO.File.Exists(sPanFile) Then
             Dim sr As StreamReader = New StreamReader(sPanFile)
             Dim writer As TextWriter = New StreamWriter(sNewPanFile, True)
-            Dim line As String : Dim ji As Integer = 0
+            Dim line As String
             line = sr.ReadLine()
             While line IsNot Nothing
                 sPostString = String.Empty
@@ -80,7 +80,6 @@ Partial Public Class PanVerification
                 End If
                 sPageHtml = line + ":" + sPageHtml
                 writer.WriteLine(sPageHtml)
-                ji = ji + 1
                 line = sr.ReadLine()
             End While
             sr.Close() : writer.Close()
@@ -92,7 +91,7 @@ Partial Public Class PanVerification
         End If
     End Sub
     Public Function getTabData(ByVal sPageHtml As String, ByVal sClass As String) As String
-        Dim sRet As String = String.Empty, sStr As String = String.Empty
+        Dim sStr As String = String.Empty
         Dim iPos As Integer = 0 : Dim iEPos As Integer = 0
         Dim sRetVal As String = Nothing
         sClass = "class=""" + sClass + """"

@@ -113,12 +113,12 @@ Public Class DwChFile
         sPostString = sPostString + "&HIDDEN_TAN_TO_DT_MM=03"
         sPostString = sPostString + "&HIDDEN_TAN_TO_DT_YY="
         sPostString = sPostString + "&TAN_NO=" + hdnA1.Value.Trim()
-        sPostString = sPostString + "&TAN_FROM_DT_DD=" + CType(hdnA2.Value.Trim().Substring(0, 2), String)
-        sPostString = sPostString + "&TAN_FROM_DT_MM=" + CType(hdnA2.Value.Trim().Substring(2, 2), String)
-        sPostString = sPostString + "&TAN_FROM_DT_YY=" + CType(hdnA2.Value.Trim().Substring(4, 4), String)
-        sPostString = sPostString + "&TAN_TO_DT_DD=" + CType(hdnA3.Value.Trim().Substring(0, 2), String)
-        sPostString = sPostString + "&TAN_TO_DT_MM=" + CType(hdnA3.Value.Trim().Substring(2, 2), String)
-        sPostString = sPostString + "&TAN_TO_DT_YY=" + CType(hdnA3.Value.Trim().Substring(4, 4), String)
+        sPostString = sPostString + "&TAN_FROM_DT_DD=" + hdnA2.Value.Trim().Substring(0, 2)
+        sPostString = sPostString + "&TAN_FROM_DT_MM=" + hdnA2.Value.Trim().Substring(2, 2)
+        sPostString = sPostString + "&TAN_FROM_DT_YY=" + hdnA2.Value.Trim().Substring(4, 4)
+        sPostString = sPostString + "&TAN_TO_DT_DD=" + hdnA3.Value.Trim().Substring(0, 2)
+        sPostString = sPostString + "&TAN_TO_DT_MM=" + hdnA3.Value.Trim().Substring(2, 2)
+        sPostString = sPostString + "&TAN_TO_DT_YY=" + hdnA3.Value.Trim().Substring(4, 4)
         sPostString = sPostString + "&submit=Download+Challan+file"
         sPostString = sPostString + "&appUser=T"
 
@@ -138,7 +138,7 @@ Public Class DwChFile
                 Throw New IOException("Invalid file name.")
             End If
             Dim MyStream As Stream : MyStream = objResp.GetResponseStream() : Dim ByteBuffer As Byte()
-            ByteBuffer = New [Byte](99999) {} : Dim BytesLength As Integer : BytesLength = ByteBuffer.Length
+            ByteBuffer = New Byte(99999) {} : Dim BytesLength As Integer : BytesLength = ByteBuffer.Length
             Dim TotalTransferdBytes As Integer : TotalTransferdBytes = 0 : Dim TransferdBytes As Integer : TransferdBytes = 0 : While BytesLength > 0
                 TransferdBytes = MyStream.Read(ByteBuffer, TotalTransferdBytes, BytesLength)
                 If TransferdBytes = 0 Then
@@ -169,8 +169,6 @@ Public Class DwChFile
 
 
     Public Function getFileName(ByVal sPageHtml As String) As String
-
-        Dim sPageCode As String = String.Empty
 
         Dim sStart As String = String.Empty
         Dim intStart As Integer = 0

@@ -101,9 +101,9 @@ Partial Class down
         End If
         Dim cc As CookieCollection = ccCookie.GetCookies(New Uri(sPostURL))
         Try
-            sCookie = ((cc(0)).ToString())
-            sCookie1 = ((cc(1)).ToString())
-            sCookie2 = ((cc(2)).ToString())
+            sCookie = cc(0).ToString()
+            sCookie1 = cc(1).ToString()
+            sCookie2 = cc(2).ToString()
         Catch
             ' The site did not set its three session cookies: the login did not go through.
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" & ObjM.reqUrl & "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
@@ -187,7 +187,6 @@ Partial Class down
 
     End Sub
     Public Function getFileName(ByVal sPageHtml As String) As String
-        Dim fName As String = String.Empty
         Dim sStartString As String = String.Empty
         Dim iStartindex As Integer = 0
         Dim iEndindex As Integer = 0

@@ -65,7 +65,7 @@ Partial Class ProUpdate
 
 
             spnInfo.InnerHtml = "Processing Please Wait..............."
-            Page.ClientScript.RegisterStartupScript(Page.[GetType](), "jsstring", "Init();", True)
+            Page.ClientScript.RegisterStartupScript(Page.GetType(), "jsstring", "Init();", True)
         End If
     End Sub
     Private Function Checklogin(sUsrId As String, sPwd As String, sDesig As String, sNwPwd As String, sEmail As String) As String

@@ -154,7 +154,7 @@ public partial class ConsoReq : System.Web.UI.Page
             sResult = ObjM.GetWebResponseString(sUrl, sReferer, "GET", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/vnd.ms-excel, application/vnd.ms-powerpoint, application/msword, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css,application/javascript, application/ecmascript, application/x-ecmascript, */*", ccCookie, null, null);
             sViewState = ObjM.GetFieldValue(sResult, "javax.faces.ViewState", false, true);
         }
-        catch (Exception exce)
+        catch (Exception)
         {
             ShowOutput("<center><b><span class=\"clsRed\">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
             spnInfo.InnerText = "";
@@ -197,7 +197,7 @@ public partial class ConsoReq : System.Web.UI.Page
         {
             sResult = ObjM.GetWebResponseString(sUrl, sReferer, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString);
         }
-        catch (Exception exce)
+        catch (Exception)
         {
             ShowOutput("<center><b><span class=\"clsRed\">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
             spnInfo.InnerText = "";
@@ -278,7 +278,7 @@ public partial class ConsoReq : System.Web.UI.Page
         {
             sResult = ObjM.GetWebResponseString(sUrl, sReferer, "POST", "image/gif, image/jpeg, image/pjpeg, image/pjpeg, application/x-shockwave-flash, application/xaml+xml, application/x-ms-xbap, application/x-ms-application,text/html,application/xhtml+xml,application/xml,text/css, */*", ccCookie, "application/x-www-form-urlencoded", sPostString);
         }
-        catch (Exception exce)
+        catch (Exception)
         {
             ShowOutput("<center><b><span class=\"clsRed\">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
             spnInfo.InnerText = "";
@@ -334,7 +334,7 @@ public partial class ConsoReq : System.Web.UI.Page
                 spnInfo.InnerText = "";
             }
         }
-        catch (Exception exce)
+        catch (Exception)
         {
             ShowOutput("<center><b><span class=\"clsRed\">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=\"button\" value=\"Close\" onClick=\"window.close();\" /></center>");
             spnInfo.InnerText = "";

@@ -45,7 +45,7 @@ Partial Class _Default
     End Sub
 
     Protected Sub btnDown16A_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Response.Redirect("Login.aspx?U=DEMO0001&P=YOUR_PASSWORD&Pview=16ADown") ': Pview=16ADown
+        Response.Redirect("Login.aspx?U=DEMO0001&P=YOUR_PASSWORD&Pview=16ADown")
     End Sub
 
     Protected Sub btnConDitionDown_Click(ByVal sender As Object, ByVal e As EventArgs)

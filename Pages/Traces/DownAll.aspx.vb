@@ -60,7 +60,7 @@ Partial Public Class DownAll
             Response.Clear()
             Response.ContentType = "application/json"
             HttpContext.Current.Response.Write(sBaseRes)
-            Response.[End]()
+            Response.End()
             Exit Sub
         End If
 
@@ -90,7 +90,7 @@ Partial Public Class DownAll
         Response.ContentType = "application/json"
 
         HttpContext.Current.Response.Write(sBaseRes.Trim())
-        Response.[End]()
+        Response.End()
     End Sub
 
     Public Sub DownLoadReqFile(ByVal ReqNo As String)
@@ -124,16 +124,13 @@ Partial Public Class DownAll
                 End If
             End Using
 
-            Dim sFile As String = sFileName
-            Dim spath As String = Server.MapPath("~/TDS-Downloads/")
-
             Response.ContentType = "application/zip"
-            Response.AddHeader("Content-Disposition", "attachment;filename=" + sFile)
+            Response.AddHeader("Content-Disposition", "attachment;filename=" + sFileName)
             Response.AddHeader("Content-Length", filedata.Length.ToString())
             Response.AddHeader("Connection", "Keep-Alive")
             Response.BinaryWrite(filedata)
             Response.Flush()
-            Response.[End]()
+            Response.End()
         Catch ex As Exception
             If HttpWResp IsNot Nothing Then HttpWResp.Close()
             ShowOutput("<center><b><span class=""clsRed"">Error Occured While Resolving Url :" + ObjM.reqUrl + "</span></b><br /><br /><input type=""button"" value=""Close"" onClick=""window.close();"" /></center>")
