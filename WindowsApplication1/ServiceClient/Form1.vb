@@ -26,18 +26,6 @@ Public Class Form1
             OutStream = New IO.FileStream(TempFile, IO.FileMode.CreateNew, IO.FileAccess.Write)
             OutStream.Write(Reply, 0, Reply.Length)
             OutStream.Close()
-            Dim NameStart As Integer
-            Dim Folder As String
-            Folder = ""
-            NameStart = 1
-            ' Finds the position just after the last backslash. For "C:\T\a.bin" the loop ends
-            ' with NameStart = 6, so Folder = "C:\T\". With no backslash, NameStart stays 1 and Folder is "".
-            Do While InStr(NameStart, TempFile, "\", CompareMethod.Text) <> 0
-                NameStart = InStr(NameStart, TempFile, "\", CompareMethod.Text)
-                NameStart = NameStart + 1
-            Loop
-
-            Folder = Mid(TempFile, 1, NameStart - 1)
             Itax = New ItaxLib.ItaxLib
             Dim Outcome As String
             ' The key is the lower-case user ID followed by the DOB without slashes. For example,
@@ -78,16 +66,6 @@ Public Class Form1
             OutStream = New IO.FileStream(TempFile, IO.FileMode.CreateNew, IO.FileAccess.Write)
             OutStream.Write(Reply, 0, Reply.Length)
             OutStream.Close()
-            Dim NameStart As Integer
-            Dim Folder As String
-            Folder = ""
-            NameStart = 1
-            Do While InStr(NameStart, TempFile, "\", CompareMethod.Text) <> 0
-                NameStart = InStr(NameStart, TempFile, "\", CompareMethod.Text)
-                NameStart = NameStart + 1
-            Loop
-
-            Folder = Mid(TempFile, 1, NameStart - 1)
             Itax = New ItaxLib.ItaxLib
             Dim Outcome As String
             ' Unlike the ITRV receipt, this key is the DOB digits alone, e.g. "01/02/1990" gives
@@ -173,6 +151,8 @@ SaveFile:
         Folder = ""
         Dim NameStart As Integer
         NameStart = 1
+        ' Finds the position just after the last backslash. For "C:\T\a.bin" the loop ends
+        ' with NameStart = 6, so Folder = "C:\T\". With no backslash, NameStart stays 1 and Folder is "".
         Do While InStr(NameStart, TempFile, "\", CompareMethod.Text) <> 0
             NameStart = InStr(NameStart, TempFile, "\", CompareMethod.Text)
             NameStart = NameStart + 1
