@@ -371,7 +371,7 @@ Public Class MDATracesLogin
             ElseIf hdnPview.Value = "SpDown" Then
                 Response.Redirect("DownAll.aspx?Dtype=SpDown")
             ElseIf hdnPview.Value = "Plist" Then
-                Response.Redirect("PanVnew.aspx")
+                Response.Redirect("PanVerification.aspx")
             ElseIf hdnPview.Value = "UnConCh" Then
                 Response.Redirect("UnconsumedCAmt.aspx")
             End If

@@ -18,6 +18,9 @@ Public Class MDATracesLogin
                     hdnU.Value = Request.Params("U").Trim().ToUpper()
                 End If
             End If
+            ' A menu that keeps the password out of the address leaves it in the session, for this one login.
+            hdnP.Value = Session("LoginPwd") & ""
+            Session.Remove("LoginPwd")
             If Not Request.Params("P") Is Nothing Then
                 If Request.Params("P").Trim() <> "" Then
                     hdnP.Value = Request.Params("P").Trim()
@@ -89,7 +92,7 @@ Public Class MDATracesLogin
                     Session("NewPwd") = sNewPwd
                     Session("Mob") = sMobNo
                     Session("Email") = sEmail
-                ElseIf hdnPview.Value = "Conso" OrElse hdnPview.Value = "Just" OrElse hdnPview.Value = "Req16A" OrElse hdnPview.Value = "Req16" Then
+                ElseIf hdnPview.Value = "Conso" OrElse hdnPview.Value = "Just" OrElse hdnPview.Value = "Req16A" OrElse hdnPview.Value = "Req16" OrElse hdnPview.Value = "Req27D" Then
                     Dim sFY As String = Nothing, sQtr As String = Nothing, sFormType As String = Nothing
                     Dim sRecNo As String = Nothing, sBsrCode As String = Nothing, sChallanNo As String = Nothing
                     Dim sChallanDate As String = Nothing, sChallanAmt As String = Nothing
@@ -324,6 +327,8 @@ Public Class MDATracesLogin
                 Response.Redirect("Req16A.aspx")
             ElseIf hdnPview.Value = "Req16" Then
                 Response.Redirect("ReqFrm16.aspx")
+            ElseIf hdnPview.Value = "Req27D" Then
+                Response.Redirect("Req27D.aspx")
             ElseIf hdnPview.Value = "CDown" Then
                 Response.Redirect("DownAll.aspx?Dtype=CFAA")
             ElseIf hdnPview.Value = "DefDown" Then

@@ -17,19 +17,24 @@ Partial Class _Default
     End Sub
     Protected Sub btnConso_Click(sender As Object, e As EventArgs)
 
-       Response.Redirect("ConsoReq.aspx?U=USER0001&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+       RedirectThroughLogin("Pview=Conso&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
 
     End Sub
     Protected Sub btnJustReq_Click(sender As Object, e As EventArgs)
-        Response.Redirect("JustiReq.aspx?U=USER0001&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+        RedirectThroughLogin("Pview=Just&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
     End Sub
     Protected Sub btnDeductorReg_Click(sender As Object, e As EventArgs)
         Response.Redirect("DeductorReg.aspx")
     End Sub
     Protected Sub btnDownloads_Click(sender As Object, e As EventArgs)
-        Response.Redirect("DownAll.aspx?U=USER0001")
+        RedirectThroughLogin("Pview=Down")
     End Sub
     Protected Sub btnReq16A_Click(sender As Object, e As EventArgs)
-        Response.Redirect("Req16A.aspx?U=USER0001&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+        RedirectThroughLogin("Pview=Req16A&FY=2012&Q=3&FT=26Q&RN=012345678901234&BC=0220456&CN=00006&CD=04-Jul-2012&CA=4950.00&P123=AAAAA1111A$BBBBB2222B$CCCCC3333C&A123=1590.00$2470.00$890.00")
+    End Sub
+    Private Sub RedirectThroughLogin(sQuery As String)
+        ' The password reaches the login in the session, not in its address.
+        Session("LoginPwd") = "PASSWORD"
+        Response.Redirect("../Login.aspx?U=USER0001&T=MUMB54321C&" & sQuery)
     End Sub
 End Class

@@ -9,6 +9,7 @@
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.IO
+Imports System.IO.Compression
 Imports System.Net
 Imports System.Text
 Imports System.Web
@@ -16,6 +17,7 @@ Imports System.Web
 Module Program
     Private ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly Sessions As New Dictionary(Of String, PortalSession)
+    Private ReadOnly Requests As New List(Of DownloadRequest)
     Private ReadOnly Random As New Random()
     Private Accounts As List(Of String())
     Private RequestNumber As Integer = 5210000
@@ -27,6 +29,13 @@ Module Program
         Public AuthCode As String
         Public ViewState As String
         Public NewPassword As String
+        Public DownloadType As String
+    End Class
+
+    Private Class DownloadRequest
+        Public Number As String
+        Public Type As String
+        Public Statement As String()
     End Class
 
     Sub Main(ByVal args() As String)
@@ -94,6 +103,10 @@ Module Program
             s.Captcha = Token(6)
             Console.WriteLine("captcha " & s.Captcha)
             Send(context, 200, "image/png", CaptchaImage(s.Captcha))
+        ElseIf host = "www.tdscpc.gov.in" AndAlso s.Account IsNot Nothing AndAlso page = "app/GetReqListServlet" Then
+            Send(context, 200, "application/json", Encoding.UTF8.GetBytes(RequestList(s)))
+        ElseIf host = "www.tdscpc.gov.in" AndAlso s.Account IsNot Nothing AndAlso (page = "app/DownloadServlet" OrElse page.StartsWith("app/ded/files/")) Then
+            RequestedFile(context, page, s)
         ElseIf host = "www.tdscpc.gov.in" Then
             Send(context, 200, "text/html; charset=utf-8", Encoding.UTF8.GetBytes(Traces(page, context.Request.HttpMethod = "POST", context.Request.QueryString, form, s)))
         ElseIf host = "onlineservices.tin.nsdl.com" Then
@@ -210,7 +223,10 @@ Module Program
                 End If
         End Select
         Select Case page
+            Case "app/ded/filedownload.xhtml"
+                Return Html("Requested Downloads", "<p>Requests of TAN " & s.Account(2) & ": " & RequestsOf(s).Count() & "</p>")
             Case "app/ded/downloadreqspec.xhtml"
+                s.DownloadType = If(query("dt") = "5", "Conso", "Just")
                 s.Statement = FindStatement(s, query("fy"), query("qr"), query("ft"))
                 If s.Statement Is Nothing Then Return Html("Download Request", ErrorDiv("No statement found for FY " & query("fy") & " Q" & query("qr") & " Form " & query("ft")))
                 Return KycForm(s, "")
@@ -222,10 +238,12 @@ Module Program
                 If s.AuthCode Is Nothing OrElse form("authcode") <> s.AuthCode Then Return Html("Download Request", ErrorDiv("Invalid authentication code"))
                 s.AuthCode = Nothing
                 RequestNumber += 1
+                Requests.Add(New DownloadRequest With {.Number = RequestNumber.ToString(), .Type = s.DownloadType, .Statement = s.Statement})
                 Console.WriteLine("request " & RequestNumber)
                 Return Html("Download Request Confirmation", "<h2>Download Request Confirmation</h2><div id=""myProfile""><div>Request Number: " & RequestNumber &
                             "</div><div>TAN " & s.Account(2) & ", FY " & s.Statement(1) & ", Q" & s.Statement(2) & ", Form " & s.Statement(3) & "</div></div>")
             Case "app/ded/download27d.xhtml"
+                s.DownloadType = "27D"
                 s.Statement = FindStatement(s, form("bulkfinYr"), form("bulkquarter"), form("bulkformType"))
                 If s.Statement Is Nothing Then Return Html("Form 27D", ErrorDiv("No statement found for FY " & form("bulkfinYr") & " Q" & form("bulkquarter") & " Form " & form("bulkformType")))
                 Dim names As String() = s.Account(3).Split(" "c)
@@ -261,6 +279,42 @@ Module Program
         End Select
         Return Html("Not Found", ErrorDiv("Page not found"))
     End Function
+
+    Private Function RequestsOf(ByVal s As PortalSession) As IEnumerable(Of DownloadRequest)
+        Return Requests.Where(Function(r) r.Statement(0) = s.Account(2))
+    End Function
+
+    ''' <summary>The TAN's download requests as JSON, all on one page, with the fields that the view DownAll.aspx reads.</summary>
+    Private Function RequestList(ByVal s As PortalSession) As String
+        Return "{""page"":1,""rows"":[" & String.Join(",", RequestsOf(s).Select(
+            Function(r) "{""reqNo"":""" & r.Number & """,""finYr"":""" & r.Statement(1) & "-" & (CInt(r.Statement(1)) + 1).ToString().Substring(2) &
+                        """,""qrtr"":""Q" & r.Statement(2) & """,""frmType"":""" & r.Statement(3) & """,""type"":""" & r.Type & """}")) & "]}"
+    End Function
+
+    ''' <summary>
+    ''' The file of one of the TAN's requests, a zip of its statement's line. DownloadServlet redirects to
+    ''' /app/ded/files/TAN/number/name, as the page takes the file's name from that place in the address.
+    ''' </summary>
+    Private Sub RequestedFile(ByVal context As HttpListenerContext, ByVal page As String, ByVal s As PortalSession)
+        Dim redirect As Boolean = page = "app/DownloadServlet"
+        Dim number As String = If(redirect, context.Request.QueryString("reqNo"), page.Split("/"c).ElementAtOrDefault(4))
+        Dim found As DownloadRequest = RequestsOf(s).FirstOrDefault(Function(r) r.Number = number)
+        If found Is Nothing Then
+            Send(context, 404, "text/plain", Encoding.UTF8.GetBytes("No such request"))
+            Return
+        End If
+        Dim name As String = found.Type & "_" & number
+        If redirect Then
+            context.Response.RedirectLocation = "ded/files/" & s.Account(2) & "/" & number & "/" & name & ".zip"
+            Send(context, 302, "text/plain", New Byte() {})
+            Return
+        End If
+        Dim stream As New MemoryStream()
+        Using zip As New ZipArchive(stream, ZipArchiveMode.Create), writer As New StreamWriter(zip.CreateEntry(name & ".txt").Open())
+            writer.Write(String.Join("^", found.Statement) & vbCrLf)
+        End Using
+        Send(context, 200, "application/zip", stream.ToArray())
+    End Sub
 
     ''' <summary>
     ''' OLTAS challan file for a TAN and a period (ddMMyyyy dates posted as day, month, year), from

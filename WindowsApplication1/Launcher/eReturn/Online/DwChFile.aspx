@@ -1,7 +1,11 @@
 <%@ Page Language="C#" AutoEventWireup="true" Inherits="DwChFile, Pages.Nsdl" %>
 <html>
 <head id="Head1" runat="server"><title>Challan File Download</title>
-<script type="text/javascript">function Init() { document.getElementById('btnLoad').click(); }</script>
+<script type="text/javascript">
+function Init() { document.getElementById('btnLoad').click(); }
+// The wait leaves time to read the saved file's path.
+function CloseWin() { setTimeout(function () { window.close(); }, 5000); }
+</script>
 </head>
 <body>
 <form id="form1" runat="server">

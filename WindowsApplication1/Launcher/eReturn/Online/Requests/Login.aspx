@@ -18,7 +18,7 @@ function NewCaptcha() { document.getElementById('hdn1').value = '2'; document.ge
 <asp:Button ID="btnLoad" runat="server" Text="Go" OnClick="btnLoad_Click" style="display:none" />
 <span id="spnInfo" runat="server"></span>
 <asp:Panel ID="Panel1" runat="server">
-<img id="captchaImg" runat="server" src="CapchaIM/tt.png" alt="captcha" />
+<img id="captchaImg" runat="server" src="../CapchaIM/tt.png" alt="captcha" />
 <input type="button" value="New captcha" onclick="NewCaptcha();" /><br />
 Captcha: <input type="text" id="txtCaptcha" /> <input type="button" value="Login" onclick="Login();" />
 </asp:Panel>
